@@ -1,0 +1,124 @@
+Imports System.Net.Sockets
+Imports System.Net
+Imports System.Threading
+Imports System.Timers
+
+''' <summary>
+''' Reports through Status whether a TCP connection to a server and port can be opened. Its timer is
+''' a Windows Forms timer, so Tick runs on the UI thread.
+''' </summary>
+Public Class IPConnectionChecker
+
+    ''' <summary>
+    ''' Makes one connect attempt and raises exactly one result.
+    ''' </summary>
+    Private Class Checker
+
+        Private s As Socket
+
+        Private m_server As String
+        Private m_port As Integer
+
+        Event Status(ByVal status As ADAT.Enums.ConnectionCheckStatus)
+
+        Sub New(ByVal Server As String, ByVal Port As Integer)
+            'do simple initialisation
+            m_server = Server
+            m_port = Port
+        End Sub
+
+        ''' <summary>
+        ''' A name lookup failure escapes Connect and is reported as Error. Any failure caught
+        ''' inside Connect is reported as Timeout.
+        ''' </summary>
+        Sub start()
+            'connect
+            Dim conok As Boolean
+            Dim errocc As Boolean = False
+            Try
+                conok = Connect()
+            Catch ex As Exception
+                errocc = True
+            End Try
+
+            If errocc Then
+                RaiseEvent Status(ADAT.Enums.ConnectionCheckStatus.Error)
+            Else
+                If conok Then
+                    RaiseEvent Status(ADAT.Enums.ConnectionCheckStatus.ConnectionAvailable)
+                Else
+                    RaiseEvent Status(ADAT.Enums.ConnectionCheckStatus.Timeout)
+                End If
+            End If
+
+            'disconnect
+            Try
+                Disconnect()
+            Catch ex As Exception
+
+            End Try
+
+        End Sub
+
+        Private Function Connect() As Boolean
+            Dim host As System.Net.IPHostEntry
+
+            ' This is outside the Try below, so a lookup failure reaches start.
+            host = Dns.GetHostEntry(m_server)
+
+            Dim aliases() As String = host.Aliases
+            Dim ips() As System.Net.IPAddress = host.AddressList
+
+            Try
+                ' IPv4 only, and only the first resolved address is tried.
+                s = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+                Dim localEndPoint As New IPEndPoint(ips(0), m_port)
+
+                s.Connect(localEndPoint)
+
+                Return True
+
+            Catch se As SocketException
+            Catch e As System.ArgumentNullException
+            Catch e As System.ObjectDisposedException
+            Catch e As System.Security.SecurityException
+            Catch e As System.InvalidOperationException
+            Catch e As Exception
+            End Try
+
+            ' Every caught failure ends here, not just timeouts.
+            Return False
+
+        End Function
+
+        Private Sub Disconnect()
+            'close socket if it's connected
+            If s.Connected Then
+                s.Close()
+            End If
+        End Sub
+
+    End Class
+
+    Private WithEvents m_thread As Thread
+    Private WithEvents m_timer As New Windows.Forms.Timer
+    Private WithEvents m_checker As Checker
+    Event Status(ByVal status As ADAT.Enums.ConnectionCheckStatus)
+
+    Private Sub m_timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_timer.Tick
+        ' While the check thread runs, each tick reports Searching. Once the thread has ended, the
+        ' timer stops itself.
+        If m_thread.IsAlive Then
+            RaiseEvent Status(ADAT.Enums.ConnectionCheckStatus.Searching)
+        Else
+            m_timer.Stop()
+        End If
+    End Sub
+
+    Private Sub m_checker_Status(ByVal status As ADAT.Enums.ConnectionCheckStatus) Handles m_checker.Status
+        ' Stops the timer so no further Searching is reported after the result.
+        m_timer.Stop()
+        RaiseEvent Status(status)
+    End Sub
+
+End Class
