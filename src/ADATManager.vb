@@ -1383,8 +1383,8 @@ Public Class ADATManager
         If ds.Tables(0) IsNot Nothing AndAlso ds.Tables(0).Rows.Count > 0 Then
             Dim row As DataRow = ds.Tables(0).Rows(0)
             otherExtension = New CallLeg(
-                dStr(row("callerID"), "", "", False),
-                dStr(row("callerName"), "", "", False))
+                cDatabase.dStr(row("callerID"), "", "", False),
+                cDatabase.dStr(row("callerName"), "", "", False))
         End If
         Return New UserAttachedEventParameters(otherExtension, ownExtension, -1, UniqueId, Nothing)
     End Function

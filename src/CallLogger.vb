@@ -1,3 +1,4 @@
+Imports ADAT.GenericFunctions
 Public Class CallLogger
 
 #Region "Public properties"
@@ -80,7 +81,7 @@ Public Class CallLogger
         ' A call with no record counts as not answered.
         If Row Is Nothing Then Return False
         ' return upDetected
-        Return TTT.database.Generic.dBool(Row.Item("UpDetected"), False, False)
+        Return cDatabase.dBool(Row.Item("UpDetected"), False, False)
     End Function
 
     Public Function countDialRecordsByAsteriskID(ByVal AsteriskID As String) As Integer

@@ -105,6 +105,19 @@ Public Class IPConnectionChecker
     Private WithEvents m_checker As Checker
     Event Status(ByVal status As ADAT.Enums.ConnectionCheckStatus)
 
+    ''' <summary>
+    ''' Starts one check on a background thread; every interval milliseconds Searching is reported
+    ''' until the result arrives.
+    ''' </summary>
+    Public Sub Check(ByVal server As String, ByVal port As Integer, ByVal interval As Integer)
+        m_checker = New Checker(server, port)
+        m_thread = New Thread(AddressOf m_checker.start)
+        m_thread.IsBackground = True
+        m_timer.Interval = interval
+        m_timer.Start()
+        m_thread.Start()
+    End Sub
+
     Private Sub m_timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_timer.Tick
         ' While the check thread runs, each tick reports Searching. Once the thread has ended, the
         ' timer stops itself.

@@ -24,7 +24,7 @@ Friend NotInheritable Class NativeMethods
     ''' The point is filled in by the call. It holds screen coordinates.
     ''' </summary>
     <DllImport("user32.dll", EntryPoint:="GetCursorPos")> _
-    Friend Shared Function GetCursorPos(<[In](), Out()> ByRef pt As WindowsIntegration.POINT) As Boolean
+    Friend Shared Function GetCursorPos(<[In](), Out()> ByRef pt As WindowsIntegration.POINT_TYPE) As Boolean
     End Function
 #End Region
 

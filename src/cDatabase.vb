@@ -389,13 +389,13 @@ Public Class cDatabase
         If FirstField Is Nothing Then
             ReDim arrReturn(RecordCount - 1)
             For idx As Integer = 0 To RecordCount - 1
-                arrReturn(idx) = TTT.database.dStr(oDataTable.Rows(idx)(ColumnName), "", "", True)
+                arrReturn(idx) = dStr(oDataTable.Rows(idx)(ColumnName), "", "", True)
             Next
         Else
             ReDim arrReturn(RecordCount)
             arrReturn(0) = FirstField
             For idx As Integer = 0 To RecordCount - 1
-                arrReturn(idx + 1) = TTT.database.dStr(oDataTable.Rows(idx)(ColumnName), "", "", True)
+                arrReturn(idx + 1) = dStr(oDataTable.Rows(idx)(ColumnName), "", "", True)
             Next
         End If
 
@@ -414,13 +414,13 @@ Public Class cDatabase
         If FirstField Is Nothing Then
             ReDim arrReturn(RecordCount - 1)
             For idx As Integer = 0 To RecordCount - 1
-                arrReturn(idx) = TTT.database.dStr(oDataTable.Rows(idx)(ColumnIndex), "", "", True)
+                arrReturn(idx) = dStr(oDataTable.Rows(idx)(ColumnIndex), "", "", True)
             Next
         Else
             ReDim arrReturn(RecordCount)
             arrReturn(0) = FirstField
             For idx As Integer = 0 To RecordCount - 1
-                arrReturn(idx + 1) = TTT.database.dStr(oDataTable.Rows(idx)(ColumnIndex), "", "", True)
+                arrReturn(idx + 1) = dStr(oDataTable.Rows(idx)(ColumnIndex), "", "", True)
             Next
         End If
 

@@ -17,7 +17,7 @@ Public Class cfsContacts
     Private m_changed As Boolean = False
     Private m_enablechangedetection As Boolean = False
     Public Event SettingsChanged(ByVal sender As Object, ByVal e As Events.SettingsChangedEventArgs) Implements ISettings.SettingsChanged
-    Public Event WarningDuringSave(ByVal sender As Object, ByVal e As Events.SaveSettingsEventArgs) Implements ISettings.WarningDuringSave
+    Public Event WarningDuringSave(ByVal sender As Object, ByVal e As Events.WarningDuringSaveEventArgs) Implements ISettings.WarningDuringSave
 
     Public ReadOnly Property Key() As String Implements ISettings.Key
         Get

@@ -240,9 +240,11 @@ Public Class frmADAT
                 e.Cancel = False
         End Select
 
-        If e.Cancel = False Then
+        ' Application.Exit, called by RealShutdown, closes the form again with ApplicationExitCall;
+        ' shutting down once more would recurse.
+        If e.Cancel = False AndAlso e.CloseReason <> CloseReason.ApplicationExitCall Then
             Me.RealShutdown()
-        Else
+        ElseIf e.Cancel Then
             showThisForm(False)
         End If
     End Sub
@@ -618,6 +620,23 @@ Public Class frmADAT
     End Property
 
 #Region "Suggestbox code"
+
+    ''' <summary>
+    ''' (Re)creates the suggestion list in pnlPhoneBook, fed by the manager's contacts.
+    ''' </summary>
+    Public Sub initializeSuggestBox()
+        If m_PhoneBook IsNot Nothing Then
+            Me.pnlPhoneBook.Controls.Remove(m_PhoneBook)
+            m_PhoneBook.Dispose()
+        End If
+        m_PhoneBook = New ucPhoneBook
+        m_PhoneBook.Dock = DockStyle.Fill
+        m_PhoneBook.Visible = False
+        m_PhoneBook.SetContactFunction(AddressOf Me.Manager.getContacts)
+        AddHandler m_PhoneBook.PhonenumberSet, AddressOf PhoneBook_ClickedItem
+        AddHandler m_PhoneBook.PhonenumberSuggestionSizeChanged, AddressOf PhoneBook_Resized
+        Me.pnlPhoneBook.Controls.Add(m_PhoneBook)
+    End Sub
 
     Public Sub setPhoneNumber(ByVal NameOrNumber As String)
         Me.tbPhoneNumber.Text = NameOrNumber

@@ -15,6 +15,7 @@ Partial Class frmFlashPanel
     End Sub
 
     'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -71,5 +72,7 @@ Partial Class frmFlashPanel
         Me.ResumeLayout(False)
 
     End Sub
+    Friend WithEvents ilStatusIcons As System.Windows.Forms.ImageList
+    Friend WithEvents ListView1 As System.Windows.Forms.ListView
 
 End Class

@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 ''' Always-on-top panel with one FlashPanelContact row per monitored extension, rows 29 pixels
 ''' apart. It pops up on activity and fades out once the cursor is off the form.
 ''' </summary>
-Public Class frmFlashPanel
+Partial Public Class frmFlashPanel
 
     Public Event ClickedContact(ByVal sender As Object, ByVal e As ContactClickEventArgs)
 

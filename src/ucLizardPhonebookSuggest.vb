@@ -44,8 +44,8 @@ Const SuggestColumnPhonenumber As Integer = 2
                 Dim dataitems(data.Rows.Count - 1) As ListViewItem
                 For r = 0 To data.Rows.Count - 1
                     Dim dr As DataRow = data.Rows(r)
-                    Dim temp As New ListViewItem(New String() {TTT.database.Generic.dStr(dr.Item("Name"), "", "", False), _
-                                                             TTT.database.Generic.dStr(dr.Item("Company"), "", "", False), _
+                    Dim temp As New ListViewItem(New String() {cDatabase.dStr(dr.Item("Name"), "", "", False), _
+                                                             cDatabase.dStr(dr.Item("Company"), "", "", False), _
                                                              (CType(dr.Item("Numbers"), NumberInfo())(0)).Number, _
                                                              CType(dr.Item("Numbers"), NumberInfo()).Length})
                     temp.ImageIndex = (CType(dr.Item("Numbers"), NumberInfo())(0)).Type

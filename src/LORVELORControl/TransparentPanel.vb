@@ -1,7 +1,7 @@
 Option Explicit On
 Imports System.Windows.Forms
 
-Namespace LORVELORControl
+Namespace TTTControl
     Public Class TransparentPanel
         Inherits Panel
 

@@ -1,0 +1,67 @@
+Imports System.Threading
+
+''' <summary>
+''' Starts ADAT once in this test process through its own start (My.MyApplication.Main) on a
+''' UI thread, with settings reset first, and runs test steps on that thread.
+''' </summary>
+Friend Module TheProgram
+    Private uiThread As Thread
+    Public ReadOnly DataFolder As String = IO.Path.Combine(IO.Path.GetTempPath(), "adat-tests-" & Process.GetCurrentProcess().Id)
+
+    Public ReadOnly Property Settings As ADAT.My.MySettings
+        Get
+            Return ADAT.My.MySettings.Default
+        End Get
+    End Property
+
+    ''' <summary>The main form, started on first use with the given settings applied.</summary>
+    Public Function Start(Optional seed As Action(Of ADAT.My.MySettings) = Nothing, Optional args As String() = Nothing) As ADAT.frmADAT
+        If uiThread Is Nothing Then
+            IO.Directory.CreateDirectory(DataFolder)
+            Settings.Reset()
+            Settings.HasBeenUpgraded = True
+            Settings.DatabaseFileLocation = DataFolder
+            Settings.AutoConnectOnStartup = False
+            If seed IsNot Nothing Then seed(Settings)
+            Settings.Save()
+            uiThread = New Thread(Sub() ADAT.My.MyApplication.Main(If(args, New String() {})))
+            uiThread.SetApartmentState(ApartmentState.STA)
+            uiThread.IsBackground = True
+            uiThread.Start()
+            WaitFor(Function() MainForm() IsNot Nothing AndAlso MainForm().IsHandleCreated, 120000)
+        End If
+        Return MainForm()
+    End Function
+
+    Public Function MainForm() As ADAT.frmADAT
+        Return Application.OpenForms.OfType(Of ADAT.frmADAT)().FirstOrDefault()
+    End Function
+
+    Public ReadOnly Property IsRunning As Boolean
+        Get
+            Return uiThread IsNot Nothing AndAlso uiThread.IsAlive
+        End Get
+    End Property
+
+    ''' <summary>Runs f on the UI thread and returns its value.</summary>
+    Public Function OnUi(Of T)(f As Func(Of T)) As T
+        Return CType(MainForm().Invoke(f), T)
+    End Function
+
+    Public Sub OnUi(a As Action)
+        MainForm().Invoke(a)
+    End Sub
+
+    Public Sub WaitFor(condition As Func(Of Boolean), Optional timeoutMs As Integer = 15000)
+        Dim until As Date = Now.AddMilliseconds(timeoutMs)
+        While Not condition()
+            If Now > until Then Throw New TimeoutException("condition not met in " & timeoutMs & " ms")
+            Thread.Sleep(50)
+        End While
+    End Sub
+
+    ''' <summary>Reads a private field of an object of the program.</summary>
+    Public Function Field(Of T)(owner As Object, name As String) As T
+        Return CType(owner.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), T)
+    End Function
+End Module
