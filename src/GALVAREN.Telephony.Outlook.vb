@@ -92,12 +92,12 @@ Public Class Contacts
                 Dim dvtmp As DataView = New DataView(dsTempContainer.Tables("Contact"))
                 dvtmp.RowFilter = "Numbers IS NOT NULL"
                 dtMain = dvtmp.ToTable()
+                dsMain.Tables("Contact").Merge(dtMain)
             Catch ex As Exception
                 ' Appended directly after any Outlook message, with no separator.
                 retv.errorinfo.ErrorMessage &= "Error while loading contacts from specified URI. (" & ex.Message & ")"
             End Try
         End If
-        dsMain.Tables("Contact").Merge(dsTempContainer.Tables("Contact"))
         retv.data = New DataView(dsMain.Tables("Contact"))
         Return retv
     End Function
