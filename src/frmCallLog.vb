@@ -89,8 +89,8 @@ Public Class frmCallLog
     End Sub
 
     Private Sub LoadColumns(ByRef CallLogGridView As DataGridView)
-        ' Passing True makes the cells display Icon values, which doDatabind assigns.
-        Dim CallStatusColumn As New DataGridViewImageColumn(True)
+        ' The cells display the images that doDatabind assigns.
+        Dim CallStatusColumn As New DataGridViewImageColumn()
         With CallStatusColumn
             .HeaderText = ""
             .Name = "gvcCallStatusIcon"
@@ -199,16 +199,16 @@ Public Class frmCallLog
             Select Case CallStatusID
                 Case 2
                     cell.Value = New Icon( _
-                    my.Resources.ico_Log_MissingIn, 16, 16)
+                    my.Resources.ico_Log_MissingIn, 16, 16).ToBitmap
                 Case 8
                     cell.Value = New Icon( _
-                    my.Resources.ico_Log_MissingOut, 16, 16)
+                    my.Resources.ico_Log_MissingOut, 16, 16).ToBitmap
                 Case 5, 6, 7
                     cell.Value = New Icon( _
-                    my.Resources.ico_Log_CalledOut, 16, 16)
+                    my.Resources.ico_Log_CalledOut, 16, 16).ToBitmap
                 Case 1, 3, 4
                     cell.Value = New Icon( _
-                        my.Resources.ico_Log_CalledIn, 16, 16)
+                        my.Resources.ico_Log_CalledIn, 16, 16).ToBitmap
             End Select
         End If
 
