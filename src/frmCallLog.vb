@@ -353,7 +353,7 @@ Public Class frmCallLog
     Private Function CheckClipBoardEmpty() As Boolean
         ' Only string data on the clipboard triggers the prompt; any other content is overwritten
         ' without asking.
-        If Clipboard.GetDataObject.GetDataPresent("System.String") Then
+        If Clipboard.GetDataObject?.GetDataPresent("System.String") Then
             Dim ExportOverwriteConfirmation As System.Windows.Forms.DialogResult = _
                 MessageBox.Show _
                 ( _
