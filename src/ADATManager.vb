@@ -765,7 +765,11 @@ Public Class ADATManager
         ' The database is retried here, because it may have failed at startup and left the call
         ' log without a data layer.
         If mFormCallLog.DataLayer Is Nothing Then
-            mFormCallLog.DataLayer = getCallLogDatabase()
+            Try
+                mFormCallLog.DataLayer = getCallLogDatabase()
+            Catch ex As Exception
+                My.LogManager.WriteEntry("Error while retrieving call log database", "Exception: " + ex.ToString, EventLogEntryType.Warning, -1)
+            End Try
         End If
         If mFormCallLog.DataLayer Is Nothing Then
             'no datalayer?

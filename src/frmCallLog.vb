@@ -66,7 +66,7 @@ Public Class frmCallLog
     End Property
 
     Private Sub loadData()
-        If _DataAdapter Is Nothing Then
+        If DataLayer Is Nothing Then
             Return
         End If
 
