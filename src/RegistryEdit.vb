@@ -7,7 +7,7 @@ Public Class RegistryEdit
       Else
          CallToKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\")
       End If
-      If CallToKey.OpenSubKey("callto") Is Nothing Then
+      If CallToKey?.OpenSubKey("callto") Is Nothing Then
          Return False
       Else
          Return True
@@ -21,7 +21,7 @@ Public Class RegistryEdit
       Else
          CallToKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\")
       End If
-      CallToCmdKey = CallToKey.OpenSubKey("callto\")
+      CallToCmdKey = CallToKey?.OpenSubKey("callto\")
       If CallToCmdKey IsNot Nothing Then
          CallToCmdKey = CallToCmdKey.OpenSubKey("DefaultIcon\")
       Else
@@ -79,7 +79,7 @@ Public Class RegistryEdit
          Dim CalltoShellOpenKey As Microsoft.Win32.RegistryKey
          Dim CallToShellOpenCommandKey As Microsoft.Win32.RegistryKey
          If ForCurrentUser Then
-            CallToKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Classes\", True)
+            CallToKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Classes\")
          Else
             CallToKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\", True)
          End If
@@ -143,7 +143,7 @@ Public Class RegistryEdit
       Else
          CallToKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\")
       End If
-      CallToProtocolKey = CallToKey.OpenSubKey("callto\")
+      CallToProtocolKey = CallToKey?.OpenSubKey("callto\")
       If CallToProtocolKey Is Nothing Then
          CallToDescription = String.Empty
          CallToURL = String.Empty
@@ -210,7 +210,7 @@ Public Class RegistryEdit
             Case Enums.RegistryState.Checked, Enums.RegistryState.Different
                IEContextMenu_Remove()
          End Select
-         Dim IEKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\", True)
+         Dim IEKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Internet Explorer\")
          Dim IEMenuExtKey As Microsoft.Win32.RegistryKey = IEKey.OpenSubKey("MenuExt", True)
          If IEMenuExtKey Is Nothing Then
             ' The key is opened again with write access so that IEMenuExtKey is a writable handle
@@ -366,7 +366,7 @@ Public Class RegistryEdit
          ' the write fails.
          AutoRun_Remove_CurrentUser()
          Dim key As Microsoft.Win32.RegistryKey
-         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+         key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
          ' The location is written without quotes and with no arguments, only under HKCU.
          key.SetValue(My.Resources.RegAutorunValueName, System.Reflection.Assembly.GetExecutingAssembly.Location, Microsoft.Win32.RegistryValueKind.String)
          key.Close()
