@@ -433,8 +433,12 @@ Public Class cfsAccount
         setChanged()
     End Sub
 
+    ''' <summary>
+    ''' A removed row lies before the trailing new-row placeholder. Under Mono a grid also drops the
+    ''' placeholder itself (the last row) when it rebinds or is disposed, which is no edit.
+    ''' </summary>
     Private Sub DataGridView1_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles DataGridView1.RowsRemoved
-        setChanged()
+        If e.RowIndex < DataGridView1.Rows.Count Then setChanged()
     End Sub
 
     Private Sub DataGridView2_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView2.CellValueChanged
@@ -442,7 +446,7 @@ Public Class cfsAccount
     End Sub
 
     Private Sub DataGridView2_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles DataGridView2.RowsRemoved
-        setChanged()
+        If e.RowIndex < DataGridView2.Rows.Count Then setChanged()
     End Sub
 
 
@@ -1029,9 +1033,10 @@ Public Class cfsAccount
     End Sub
 
     Private Sub DataGridView2_UserAddedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles DataGridView2.UserAddedRow
-        ' e.Row here is the fresh placeholder, so the row the user just started is the one above
-        ' it. Its regex cell gets an explicit False instead of staying empty.
-        DataGridView2.Rows(e.Row.Index - 1).Cells(2).Value = False
+        ' The row the user just started holds the current cell (e.Row is the fresh placeholder
+        ' below it; under Mono it is that row itself, raised as soon as the cell enters it). Its
+        ' regex cell gets an explicit False instead of staying empty.
+        DataGridView2.CurrentRow.Cells(2).Value = False
     End Sub
 
 #End Region
