@@ -45,8 +45,7 @@ Namespace My
         End Property
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
-         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming)>  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
         Public Property Accounts() As Global.System.Collections.Specialized.StringCollection
             Get
                 Return CType(Me("Accounts"),Global.System.Collections.Specialized.StringCollection)
@@ -58,7 +57,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property HotkeyAlt() As Boolean
             Get
@@ -71,7 +69,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property HotkeyCtrl() As Boolean
             Get
@@ -84,7 +81,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property HotkeyShift() As Boolean
             Get
@@ -97,7 +93,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("67")>  _
         Public Property HotkeyKey() As Integer
             Get
@@ -110,7 +105,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("-1")>  _
         Public Property DefaultCalloutAccount() As Integer
             Get
@@ -123,7 +117,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property ShowADATOnStart() As Boolean
             Get
@@ -136,7 +129,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property AutoConnectOnCalling() As Boolean
             Get
@@ -149,7 +141,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property OnlyOwnExtensionEvents() As Boolean
             Get
@@ -173,7 +164,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property AutoPickupOnDial() As Boolean
             Get
@@ -186,7 +176,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property AutoConnectOnStartup() As Boolean
             Get
@@ -199,7 +188,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property AutoReconnectOnFailure() As Boolean
             Get
@@ -236,7 +224,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property HotkeyDirectDial() As Boolean
             Get
@@ -273,7 +260,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property ContactsImportFromOutlook() As Boolean
             Get
@@ -286,7 +272,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("")>  _
         Public Property ContactsImportURI() As String
             Get
@@ -299,7 +284,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property ContactsImportURIenabled() As Boolean
             Get
@@ -324,7 +308,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property PopupBLFonAcitivity() As Boolean
             Get
@@ -349,7 +332,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property HasBeenUpgraded() As Boolean
             Get
@@ -386,7 +368,6 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.SettingsManageabilityAttribute(Global.System.Configuration.SettingsManageability.Roaming),  _
          Global.System.Configuration.DefaultSettingValueAttribute("True")>  _
         Public Property PhonebookDialOnClick() As Boolean
             Get
