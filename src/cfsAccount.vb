@@ -462,9 +462,11 @@ Public Class cfsAccount
     End Property
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
-        ' Marking the page changed is what lets saveSettings run and pass the deleted flag on.
+        ' Marking the page changed is what lets saveSettings run and pass the deleted flag on. It
+        ' runs here, since AccountDeleted takes this page out of the window before Save.
         m_deleted = True
         setChanged()
+        saveSettings()
         RaiseEvent AccountDeleted(Key)
     End Sub
 
