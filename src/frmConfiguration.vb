@@ -102,7 +102,7 @@ Public Class frmConfiguration
         settingsMenu.Nodes.Add("Account", "Account")
 
         'if accounts exist, load and display the default account. Otherwise, display add account window
-        If Not IsNothing(My.Settings.Accounts) Then
+        If SettingsAccountWrapper.getAccountsCount > 0 Then
             Dim cfsA As cfsAccount 'Account window to be displayed
 
             'Load default account
