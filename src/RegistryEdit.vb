@@ -21,7 +21,7 @@ Public Class RegistryEdit
       Else
          CallToKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\")
       End If
-      CallToCmdKey = CallToKey?.OpenSubKey("callto\")
+      CallToCmdKey = CallToKey?.OpenSubKey("callto")
       If CallToCmdKey IsNot Nothing Then
          CallToCmdKey = CallToCmdKey.OpenSubKey("DefaultIcon\")
       Else
@@ -143,7 +143,7 @@ Public Class RegistryEdit
       Else
          CallToKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\")
       End If
-      CallToProtocolKey = CallToKey?.OpenSubKey("callto\")
+      CallToProtocolKey = CallToKey?.OpenSubKey("callto")
       If CallToProtocolKey Is Nothing Then
          CallToDescription = String.Empty
          CallToURL = String.Empty
@@ -303,7 +303,7 @@ Public Class RegistryEdit
          Case Microsoft.Win32.Registry.CurrentUser.ToString
             Dim key As Microsoft.Win32.RegistryKey
             Try
-               key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run\")
+               key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
 
                ' Only the presence of the value name is checked, not what it points to. A missing
                ' Run key throws here and ends in False.
@@ -317,7 +317,7 @@ Public Class RegistryEdit
          Case Microsoft.Win32.Registry.LocalMachine.ToString
             Dim key As Microsoft.Win32.RegistryKey
             Try
-               key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run\")
+               key = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
 
                If Array.IndexOf(key.GetValueNames, My.Resources.RegAutorunValueName) > -1 Then Return True
 
@@ -336,7 +336,7 @@ Public Class RegistryEdit
    Public Shared Function AutoRun_IsSetByMe() As Enums.RegistryState
       Try
          Dim key As Microsoft.Win32.RegistryKey
-         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run\")
+         key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run")
          If Array.IndexOf(key.GetValueNames, My.Resources.RegAutorunValueName) > -1 Then
             Dim autorun As String
             Try
