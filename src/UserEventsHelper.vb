@@ -77,18 +77,18 @@ Public Class UserAttachedEventHelper
             End If
             My.LogManager.WriteEntry("SubstituteParameters(). BaseURI = [" & resulturi & "], EventParameters = [" & parameters.ToString & "]" & accstring)
             ' substitute absolute values from parameters
-            resulturi = Replace(resulturi, My.Resources.UserEventReplaceStringDA, SanitizeValue(parameters.DestinationAddress.LegID), 1, -1, CompareMethod.Text)
-            resulturi = Replace(resulturi, My.Resources.UserEventReplaceStringDAName, SanitizeValue(parameters.DestinationAddress.LegName), 1, -1, CompareMethod.Text)
-            resulturi = Replace(resulturi, My.Resources.UserEventReplaceStringOA, SanitizeValue(parameters.OriginAddress.LegID), 1, -1, CompareMethod.Text)
-            resulturi = Replace(resulturi, My.Resources.UserEventReplaceStringOAName, SanitizeValue(parameters.OriginAddress.LegName), 1, -1, CompareMethod.Text)
+            resulturi = Replace(resulturi, My.Resources.UserEventReplaceStringDA, SanitizeValue(parameters.DestinationAddress?.LegID), 1, -1, CompareMethod.Text)
+            resulturi = Replace(resulturi, My.Resources.UserEventReplaceStringDAName, SanitizeValue(parameters.DestinationAddress?.LegName), 1, -1, CompareMethod.Text)
+            resulturi = Replace(resulturi, My.Resources.UserEventReplaceStringOA, SanitizeValue(parameters.OriginAddress?.LegID), 1, -1, CompareMethod.Text)
+            resulturi = Replace(resulturi, My.Resources.UserEventReplaceStringOAName, SanitizeValue(parameters.OriginAddress?.LegName), 1, -1, CompareMethod.Text)
 
 
             ' identical to the OA defined above, will also use it in case of inconsistencies between versions
-            resulturi = Replace(resulturi, "%%CALLERID%%", SanitizeValue(parameters.OriginAddress.LegID), 1, -1, CompareMethod.Text)
-            resulturi = Replace(resulturi, "%%CALLERNAME%%", SanitizeValue(parameters.OriginAddress.LegName), 1, -1, CompareMethod.Text)
+            resulturi = Replace(resulturi, "%%CALLERID%%", SanitizeValue(parameters.OriginAddress?.LegID), 1, -1, CompareMethod.Text)
+            resulturi = Replace(resulturi, "%%CALLERNAME%%", SanitizeValue(parameters.OriginAddress?.LegName), 1, -1, CompareMethod.Text)
             ' identical to the DA defined above, will also use it in case of inconsistencies between versions
-            resulturi = Replace(resulturi, "%%OWNID%%", SanitizeValue(parameters.DestinationAddress.LegID), 1, -1, CompareMethod.Text)
-            resulturi = Replace(resulturi, "%%OWNNAME%%", SanitizeValue(parameters.DestinationAddress.LegName), 1, -1, CompareMethod.Text)
+            resulturi = Replace(resulturi, "%%OWNID%%", SanitizeValue(parameters.DestinationAddress?.LegID), 1, -1, CompareMethod.Text)
+            resulturi = Replace(resulturi, "%%OWNNAME%%", SanitizeValue(parameters.DestinationAddress?.LegName), 1, -1, CompareMethod.Text)
 
             ' more params for those who are coming up with great ideas :-)
             resulturi = Replace(resulturi, "%%isodate%%", parameters.TimeOfEvent.ToString("yyyy-MM-dd"), 1, -1, CompareMethod.Text)
