@@ -77,12 +77,12 @@ Public Class TrayManager
         Else
             m_currentringicon = 0
         End If
-        newNotifier.Icon = RingingIcons(m_currentringicon)
+        showIcon(RingingIcons(m_currentringicon))
     End Sub
 
     Private Sub StartRinger()
         m_currentringicon = 0
-        newNotifier.Icon = RingingIcons(0)
+        showIcon(RingingIcons(0))
         m_ringertimer.Start()
     End Sub
 
@@ -90,23 +90,37 @@ Public Class TrayManager
         m_ringertimer.Stop()
     End Sub
 
+    ''' <summary>
+    ''' The icon is painted on the thread that created the tray icon. Under Mono a change from
+    ''' another thread can dispose the picture while it is painted, so the change is sent there.
+    ''' </summary>
+    Private ReadOnly uiContext As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+
+    Private Sub showIcon(ByVal icon As Icon)
+        If uiContext Is Nothing Then
+            newNotifier.Icon = icon
+        Else
+            uiContext.Send(Sub(state) newNotifier.Icon = icon, Nothing)
+        End If
+    End Sub
+
     Public Sub setTrayIcon(ByVal iconType As Enums.TrayIcon)
         ' Stopped first so a pending tick cannot overwrite the static icon chosen below.
         StopRinger()
         Select Case iconType
             Case Enums.TrayIcon.Connected
-                newNotifier.Icon = ConnectedIcon
+                showIcon(ConnectedIcon)
             Case Enums.TrayIcon.Disconnected
-                newNotifier.Icon = DisconnectedIcon
+                showIcon(DisconnectedIcon)
             Case Enums.TrayIcon.Problem
-                newNotifier.Icon = ErrorIcon
+                showIcon(ErrorIcon)
             Case Enums.TrayIcon.InCall
-                newNotifier.Icon = InCallIcon
+                showIcon(InCallIcon)
             Case Enums.TrayIcon.Ringing
                 StartRinger()
             ' Any unlisted value shows as disconnected.
             Case Else
-                newNotifier.Icon = DisconnectedIcon
+                showIcon(DisconnectedIcon)
         End Select
     End Sub
 
