@@ -1,6 +1,5 @@
 ''' <summary>
-''' One contact row in the panel. A transparent overlay covers the row so that a click or hover
-''' anywhere on it reaches one set of handlers.
+''' One contact row in the panel. A click or hover anywhere on the row reaches one set of handlers.
 ''' </summary>
 Public Class FlashPanelContact
     Private m_statusicons As ImageList
@@ -17,20 +16,21 @@ Public Class FlashPanelContact
         AddClickEverywhereHandlers()
 
         m_statusicons = StatusIcons
-
-        ' The overlay is resized to match Panel1. It was added to Controls first, so it sits in
-        ' front of the labels and the icon and takes their mouse input.
-        tpOverlay.Location = Panel1.Location
-        tpOverlay.Size = Panel1.Size
     End Sub
 
 
+    ''' <summary>
+    ''' Mono paints nothing for the see-through overlay, so over the row it showed black. The
+    ''' overlay is hidden and the row's own parts take the click and hover instead.
+    ''' </summary>
     Private Sub AddClickEverywhereHandlers()
-        AddHandler tpOverlay.Click, AddressOf ContactPanelItem_Click
-        AddHandler tpOverlay.MouseHover, AddressOf ContactPanelItem_MouseHover
-        AddHandler tpOverlay.MouseLeave, AddressOf ContactPanelItem_MouseLeave
-
-        tpOverlay.Cursor = Cursors.Hand
+        tpOverlay.Visible = False
+        For Each c As Control In New Control() {Panel1, lblName, lblExtension, PictureBox1}
+            AddHandler c.Click, AddressOf ContactPanelItem_Click
+            AddHandler c.MouseHover, AddressOf ContactPanelItem_MouseHover
+            AddHandler c.MouseLeave, AddressOf ContactPanelItem_MouseLeave
+            c.Cursor = Cursors.Hand
+        Next
     End Sub
 
     Public Sub addAllHandlers(ByVal c As Control)
