@@ -95,7 +95,8 @@ Module Program
     End Function
 
     ' The call an Originate places: the calling channel rings and answers, then dials the extension,
-    ' which rings and answers; after callLength both hang up.
+    ' which rings and answers; after callLength both hang up. Each channel's events carry its own
+    ' number as caller id, as Asterisk does (the program reads its own number from its channel).
     Private Sub RunCall(h As Dictionary(Of String, String))
         Dim target = Hdr(h, "Channel"), exten = Hdr(h, "Exten"), slash = target.IndexOf("/"c)
         Dim tech = If(slash < 0, "SIP", target.Substring(0, slash)), ext = target.Substring(slash + 1)
@@ -111,13 +112,13 @@ Module Program
         Dim dst = NewChannel(tech, exten)
         Broadcast("Dial", "SubEvent", "Begin", "Channel", src.Name, "Destination", dst.Name, "UniqueID", src.Uid,
                   "DestUniqueID", dst.Uid, "CallerIDNum", ext, "CallerIDName", name, "Dialstring", exten)
-        SetState(dst, "Ringing", ext, name)
+        SetState(dst, "Ringing", exten, exten)
         Thread.Sleep(answerDelay)
-        SetState(dst, "Up", ext, name)
+        SetState(dst, "Up", exten, exten)
         Thread.Sleep(callLength)
         Broadcast("Dial", "SubEvent", "End", "Channel", src.Name, "UniqueID", src.Uid, "DialStatus", "ANSWER")
         Hangup(src, ext, name)
-        Hangup(dst, ext, name)
+        Hangup(dst, exten, exten)
     End Sub
 
     Private Function NewChannel(tech As String, ext As String) As Channel
