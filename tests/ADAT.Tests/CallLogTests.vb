@@ -6,7 +6,7 @@ Public Class CallLogTests
     Private Const Dialled As String = "ADAT: 04711"
     Private Shared ReadOnly Calls As New Lazy(Of Boolean)(AddressOf PlaceCalls)
 
-    ''' <summary>Once: a second phone calls 201 ("Log In") and 201 calls 300 ("Log Out"); the program dials 04711. Waits for their hang-ups in the log.</summary>
+    ''' <summary>Once: a second phone calls 201 ("Log In") and 201 calls 300 ("Log Out"); the program dials 04711. Waits for their three hang-ups in the log.</summary>
     Private Shared Function PlaceCalls() As Boolean
         Dim form = TheProgram.Start()
         Dim manager = Field(Of ADAT.ADATManager)(form, "_Manager")
@@ -18,11 +18,14 @@ Public Class CallLogTests
         Try
             If Not manager.isConnected() Then OnUi(Sub() Field(Of ToolStripMenuItem)(form, "_ConnectToolStripMenuItem").PerformClick())
             WaitFor(Function() manager.isConnected())
+            Dim db = Field(Of ADAT.CallLogger)(manager, "_adatCallLogger").DataLayer
+            Dim hangups As Func(Of Integer) = Function() db.getFFInt("SELECT COUNT(*) FROM StateChanges WHERE ChannelState = 'hangup'")
+            Dim before = hangups()
             phone.SendAction(New OriginateAction With {.Channel = "SIP/300", .Exten = "201", .Context = "from-internal", .CallerId = "Log In <300>", .Async = True}, 5000)
             phone.SendAction(New OriginateAction With {.Channel = "SIP/201", .Exten = "300", .Context = "from-internal", .CallerId = "Log Out <201>", .Async = True}, 5000)
             OnUi(Sub() manager.SetupCall("04711"))
-            Dim db = Field(Of ADAT.CallLogger)(manager, "_adatCallLogger").DataLayer
-            WaitFor(Function() db.getFFInt("SELECT COUNT(DISTINCT callerName) FROM StateChanges WHERE ChannelState = 'hangup' AND callerName IN ('Log In', 'Log Out', '" & Dialled & "')") = 3, 30000)
+            ' The own extension's leg of each of the three calls hangs up.
+            WaitFor(Function() hangups() >= before + 3, 30000)
         Finally
             phone.Logoff()
             Settings.Accounts(0) = account
