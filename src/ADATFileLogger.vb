@@ -15,7 +15,8 @@ Public Class ADATFileLogger
     ''' <summary>
     ''' Uses the configured folder, creating it if missing, and returns an empty string if it
     ''' cannot be created. With no setting, it uses the folder of the per-user configuration
-    ''' file.
+    ''' file, created if missing (it does not exist before the first settings save, and under Mono
+    ''' never at the path the configuration manager reports).
     ''' </summary>
     Private ReadOnly Property LogFileFolder() As String
         Get
@@ -24,6 +25,7 @@ Public Class ADATFileLogger
                 ' No path is set in the settings, so the folder of the user configuration file is used
                 Dim configuration As Configuration = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.PerUserRoamingAndLocal)
                 Dim realconfig As New IO.FileInfo(configuration.FilePath)
+                realconfig.Directory.Create()
                 FileLogFolder = realconfig.DirectoryName & "\"
             Else
                 If Not Directory.Exists(My.Settings.LogFileLocation) Then

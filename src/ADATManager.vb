@@ -1017,7 +1017,7 @@ Public Class ADATManager
         ' monitors extensions.
         If (ApplicationState = ApplicationState.Running) Then
             For Each acc As SettingsAccount In SettingsAccountWrapper.getAccounts
-                If (acc.MonitoringExtensions.Length > 0) Then
+                If (acc.MonitoringExtensions IsNot Nothing AndAlso acc.MonitoringExtensions.Length > 0) Then
                     mPanelFlash.ShowMe(True, 2000)
                     Exit For
                 End If

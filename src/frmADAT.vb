@@ -495,6 +495,7 @@ Public Class frmADAT
     Const WS_MINIMIZEBOX As Integer = &H20000
     Const WS_MAXIMIZEBOX As Integer = &H10000
     Const WS_SYSMENU As Integer = &H80000
+    Const WS_VISIBLE As Integer = &H10000000
     Const CS_DBLCLKS As Integer = &H8
 
     'Startposition
@@ -601,8 +602,9 @@ Public Class frmADAT
 
     ''' <summary>
     ''' Replaces the whole window style rather than adding to it, and only when the window is not
-    ''' minimized at the moment the handle is created. WS_MAXIMIZEBOX is left out, and CS_DBLCLKS
-    ''' makes the window receive double-click messages.
+    ''' minimized at the moment the handle is created. WS_VISIBLE is kept, so a handle recreated
+    ''' while shown (as when showThisForm changes ShowInTaskbar) comes back shown. WS_MAXIMIZEBOX
+    ''' is left out, and CS_DBLCLKS makes the window receive double-click messages.
     ''' </summary>
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
@@ -611,7 +613,7 @@ Public Class frmADAT
 
             If Not Me.WindowState = FormWindowState.Minimized Then
                 ' If window is not minimized then set the Window style field   
-                cps.Style = WS_CLIPCHILDREN Or WS_MINIMIZEBOX Or WS_SYSMENU
+                cps.Style = WS_CLIPCHILDREN Or WS_MINIMIZEBOX Or WS_SYSMENU Or (cps.Style And WS_VISIBLE)
                 ' Add class style CS_DBLCLK to class styles field   
                 cps.ClassStyle = CS_DBLCLKS
             End If
