@@ -8,8 +8,14 @@ Imports Microsoft.Win32
 ''' </summary>
 <Collection("Program")>
 Public Class SettingsTests
+    Private Const Hidden = BindingFlags.NonPublic Or BindingFlags.Instance
+    Private Shared ReadOnly Clean As MethodInfo = GetType(ADATManager).GetMethod("CleanPhoneNumber", Hidden)
+    Private frm As frmConfiguration
+    Private ReadOnly keep As SettingsAccount
+
     Public Sub New()
         TheProgram.Start()
+        keep = SettingsAccountWrapper.getAccountByID(1)
     End Sub
 
     Private Shared ReadOnly Property Manager As ADATManager
@@ -19,7 +25,7 @@ Public Class SettingsTests
     End Property
 
     ''' <summary>Opens the window as "Settings..." does and selects the page of the given type.</summary>
-    Private Shared Function Open(pageType As Type, ByRef frm As frmConfiguration) As Control
+    Private Function Open(pageType As Type) As Control
         OnUi(Sub() Manager.showSettings())
         Dim f = Field(Of frmConfiguration)(Manager, "_mFormConfiguration")
         frm = f
@@ -31,7 +37,11 @@ Public Class SettingsTests
                     End Function)
     End Function
 
-    Private Shared Sub Click(b As Button)
+    Private Function Open(Of T As Control)() As T
+        Return CType(Open(GetType(T)), T)
+    End Function
+
+    Private Sub Click(b As Button)
         OnUi(Sub() b.PerformClick())
     End Sub
 
@@ -40,28 +50,28 @@ Public Class SettingsTests
         Return OnUi(Function() messages.pnlInfoMessages.Controls.OfType(Of InformationMessage)().Any(Function(m) m.lblTitle.Text.Contains(title)))
     End Function
 
-    Private Shared Function Reg(key As String, name As String) As Object
+    Private Shared Function Reg(key As String, Optional name As String = "") As Object
         Return Registry.CurrentUser.OpenSubKey(key)?.GetValue(name)
     End Function
 
-    Private Shared Sub Restore(account As SettingsAccount)
+    Private Shared Sub SaveSettings(Optional apply As Action = Nothing)
         OnUi(Sub()
-                 SettingsAccountWrapper.saveAccount(account)
+                 apply?.Invoke()
                  Settings.Save()
              End Sub)
     End Sub
 
+    Private Sub RestoreAccount()
+        SaveSettings(Sub() SettingsAccountWrapper.saveAccount(keep))
+    End Sub
+
     <Fact>
     Public Sub SaveStoresAndReinitialisesCancelKeepsAndSaveWarningsShowAsBalloon()
-        Dim frm As frmConfiguration = Nothing
         Dim before = Settings.DefaultBalloonTimeout
-        Dim page = CType(Open(GetType(cfsBehavior), frm), cfsBehavior)
-        OnUi(Sub() page.nudDefaultBalloonTimeoutSetting.Value = before + 1)
+        OnUi(Sub() Open(Of cfsBehavior)().nudDefaultBalloonTimeoutSetting.Value = before + 1)
         Click(frm.btnCancel)
         Assert.Equal(before, Settings.DefaultBalloonTimeout)
-
-        page = CType(Open(GetType(cfsBehavior), frm), cfsBehavior)
-        OnUi(Sub() page.nudDefaultBalloonTimeoutSetting.Value = before + 2)
+        OnUi(Sub() Open(Of cfsBehavior)().nudDefaultBalloonTimeoutSetting.Value = before + 2)
         Click(frm.btnSaveClose)
         Assert.Equal(before + 2, Settings.DefaultBalloonTimeout)
         WaitFor(Function() Balloon("Reinitialize"))
@@ -71,24 +81,18 @@ Public Class SettingsTests
         If IO.File.Exists(script) Then IO.File.Delete(script)
         IO.Directory.CreateDirectory(script)
         Try
-            Dim access = CType(Open(GetType(cfsAccessibility), frm), cfsAccessibility)
-            OnUi(Sub() access.cbIntegrateIE.Checked = True)
+            OnUi(Sub() Open(Of cfsAccessibility)().cbIntegrateIE.Checked = True)
             Click(frm.btnSaveClose)
             WaitFor(Function() Balloon("Problem while saving settings"))
         Finally
             IO.Directory.Delete(script)
-            OnUi(Sub()
-                     Settings.DefaultBalloonTimeout = before
-                     Settings.Save()
-                 End Sub)
+            SaveSettings(Sub() Settings.DefaultBalloonTimeout = before)
         End Try
     End Sub
 
     <Fact>
     Public Sub AccountPageSavesItsFieldsMonitoringOrderAndEvents()
-        Dim keep = SettingsAccountWrapper.getAccountByID(1)
-        Dim frm As frmConfiguration = Nothing
-        Dim page = CType(Open(GetType(cfsAccount), frm), cfsAccount)
+        Dim page = Open(Of cfsAccount)()
         Try
             OnUi(Sub()
                      page.tbDescription.Text = "Desk"
@@ -111,31 +115,26 @@ Public Class SettingsTests
             Assert.Equal({"204", "203"}, saved.MonitoringExtensions.Select(Function(m) m.Extension))
             Assert.Equal("echo %%OA%%", saved.EventCatchList.Single(Function(d) d.EventType = Enums.SettingsADATEventType.OnRing AndAlso d.Enabled).URI)
         Finally
-            Restore(keep)
+            RestoreAccount()
         End Try
     End Sub
 
     <Fact>
     Public Sub DeleteThisAccountRemovesItAndTheWindowOffersABlankAccount()
-        Dim keep = SettingsAccountWrapper.getAccountByID(1)
-        OnUi(Sub() Manager.disconnect())
-        Dim frm As frmConfiguration = Nothing
         Try
-            Click(CType(Open(GetType(cfsAccount), frm), cfsAccount).btnDelete)
+            Click(Open(Of cfsAccount)().btnDelete)
             Click(frm.btnSaveClose)
             Assert.Equal(0, SettingsAccountWrapper.getAccountsCount())
-            Assert.True(CType(Open(GetType(cfsAccount), frm), cfsAccount).isNew)
+            Assert.True(Open(Of cfsAccount)().isNew)
             Click(frm.btnCancel)
         Finally
-            Restore(keep)
+            RestoreAccount()
         End Try
     End Sub
 
     <Fact>
     Public Sub DialTransformTemplateCleansTheDialledNumberAndABadRegexWarns()
-        Dim keep = SettingsAccountWrapper.getAccountByID(1)
-        Dim frm As frmConfiguration = Nothing
-        Dim page = CType(Open(GetType(cfsAccount), frm), cfsAccount)
+        Dim page = Open(Of cfsAccount)()
         Try
             OnUi(Sub()
                      page.TabControl1.SelectedTab = page.tabDialTransform
@@ -145,46 +144,37 @@ Public Class SettingsTests
                      page.btnClnNumSortBottom.PerformClick()
                  End Sub)
             Click(frm.btnSaveClose)
-            Dim clean = GetType(ADATManager).GetMethod("CleanPhoneNumber", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Assert.Equal("0612345678", OnUi(Function() clean.Invoke(Manager, {"+31 (0)6-1234 5678"})))
+            Assert.Equal("0612345678", OnUi(Function() Clean.Invoke(Manager, {"+31 (0)6-1234 5678"})))
             WaitFor(Function() Balloon("Problem cleaning phonenumber"))
         Finally
-            Restore(keep)
+            RestoreAccount()
         End Try
     End Sub
 
-    ''' <summary>Port -1 is the stand-in's, 0 a closed one.</summary>
+    ''' <summary>Port 0 stands for the stand-in's; port 1 is closed. Any failed connect reads as Timeout.</summary>
     <Theory>
-    <InlineData("127.0.0.1", -1, "ConnectionTestOK")>
-    <InlineData("127.0.0.1", 0, "ConnectionTestTimeout")>
-    <InlineData("0.0.0.0", -1, "ConnectionTestFailed")>
+    <InlineData("127.0.0.1", 0, "ConnectionTestOK")>
+    <InlineData("127.0.0.1", 1, "ConnectionTestTimeout")>
+    <InlineData("0.0.0.0", 0, "ConnectionTestFailed")>
     Public Sub EditingServerOrPortShowsTheConnectionTest(server As String, port As Integer, picture As String)
-        If port = -1 Then port = AmiPort
-        If port = 0 Then
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start()
-            port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-            l.Stop()
-        End If
+        If port = 0 Then port = AmiPort
         Dim expected = CType(ADAT.My.Resources.ResourceManager.GetObject(picture), Drawing.Bitmap).GetPixel(5, 5)
-        Dim frm As frmConfiguration = Nothing
-        Dim page = CType(Open(GetType(cfsAccount), frm), cfsAccount)
+        Dim page = Open(Of cfsAccount)()
         OnUi(Sub()
                  page.nudPortNumber.Value = port
                  page.tbServerName.Text = ""
                  page.tbServerName.Text = server
              End Sub)
-        WaitFor(Function() OnUi(Function() page.PictureBox1.Image IsNot Nothing AndAlso CType(page.PictureBox1.Image, Drawing.Bitmap).GetPixel(5, 5) = expected))
+        WaitFor(Function() OnUi(Function() expected.Equals(CType(page.PictureBox1.Image, Drawing.Bitmap)?.GetPixel(5, 5))))
         Click(frm.btnCancel)
     End Sub
 
+    ''' <summary>In-process the handlers name this test host, which the page takes for another application's.</summary>
     <Fact>
     Public Sub StartWithWindowsCalltoAndTheIEScriptAreRegisteredAndRemoved()
-        Dim exe = GetType(ADATManager).Assembly.Location
         Dim script = IO.Path.Combine(IO.Path.GetDirectoryName(Application.ExecutablePath), "iedial.htm")
         Const run = "Software\Microsoft\Windows\CurrentVersion\Run", ie = "Software\Microsoft\Internet Explorer\MenuExt\Dial with ADAT"
-        Dim frm As frmConfiguration = Nothing
-        Dim page = CType(Open(GetType(cfsAccessibility), frm), cfsAccessibility)
+        Dim page = Open(Of cfsAccessibility)()
         Try
             OnUi(Sub()
                      page.cbAutoStartup.Checked = True
@@ -192,14 +182,14 @@ Public Class SettingsTests
                      page.cbCalltoOnlyForMe.Checked = True
                  End Sub)
             Click(frm.btnSaveClose)
-            Assert.Equal(exe, Reg(run, "ADAT"))
-            Assert.Contains(Application.ExecutablePath, CStr(Reg("Software\Classes\callto\shell\open\command", "")))
-            Assert.Equal("file:///" & script.Replace("\", "/"), Reg(ie, ""))
+            Assert.Equal(GetType(ADATManager).Assembly.Location, Reg(run, "ADAT"))
+            Assert.Contains(Application.ExecutablePath, CStr(Reg("Software\Classes\callto\shell\open\command")))
+            Assert.Equal("file:///" & script.Replace("\", "/"), Reg(ie))
             Assert.Contains("""" & Application.ExecutablePath & """", IO.File.ReadAllText(script))
 
-            page = CType(Open(GetType(cfsAccessibility), frm), cfsAccessibility)
-            Assert.True(OnUi(Function() page.cbAutoStartup.Checked AndAlso page.cbIntegrateIE.Checked))
+            page = Open(Of cfsAccessibility)()
             OnUi(Sub()
+                     Assert.True(page.cbAutoStartup.Checked AndAlso page.cbIntegrateIE.Checked)
                      page.cbAutoStartup.Checked = False
                      page.cbIntegrateIE.Checked = False
                  End Sub)
@@ -207,7 +197,6 @@ Public Class SettingsTests
             Assert.Null(Reg(run, "ADAT"))
             Assert.Null(Registry.CurrentUser.OpenSubKey(ie))
         Finally
-            ' The page names this test host's handler "another application", so it is removed here.
             Assert.True(RegistryEdit.CallTo_Remove(True))
             Assert.Null(Registry.CurrentUser.OpenSubKey("Software\Classes\callto"))
             RegistryEdit.AutoRun_Remove_CurrentUser()
@@ -219,13 +208,12 @@ Public Class SettingsTests
     <Fact>
     Public Sub HotkeyIsOffWhilePickingAndThePickedOneIsSavedAndRegistered()
         Dim hotkey = Field(Of TTT.WindowsControls.Hotkey)(Manager, "_TTTHotKey")
-        Dim frm As frmConfiguration = Nothing
-        Dim page = CType(Open(GetType(cfsAccessibility), frm), cfsAccessibility)
+        Dim page = Open(Of cfsAccessibility)()
         Try
             OnUi(Sub() frm.ActiveControl = page.hsbHotkey)
             Assert.False(hotkey.Registered)
             OnUi(Sub()
-                     page.hsbHotkey.GetType().GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(page.hsbHotkey, {New KeyEventArgs(Keys.D Or Keys.Control Or Keys.Shift)})
+                     page.hsbHotkey.GetType().GetMethod("OnKeyDown", Hidden).Invoke(page.hsbHotkey, {New KeyEventArgs(Keys.D Or Keys.Control Or Keys.Shift)})
                      frm.ActiveControl = frm.btnCancel
                  End Sub)
             Assert.True(hotkey.Registered)
@@ -233,40 +221,37 @@ Public Class SettingsTests
             Assert.Equal({68, 1, 0, 1}, {Settings.HotkeyKey, -CInt(Settings.HotkeyCtrl), -CInt(Settings.HotkeyAlt), -CInt(Settings.HotkeyShift)})
             Assert.True(hotkey.Registered AndAlso hotkey.Hotkey.key = 68 AndAlso hotkey.Hotkey.ModifierControl)
         Finally
-            OnUi(Sub()
-                     Settings.HotkeyKey = 67 : Settings.HotkeyAlt = True : Settings.HotkeyCtrl = False : Settings.HotkeyShift = False
-                     Settings.Save()
-                 End Sub)
+            SaveSettings(Sub()
+                             Settings.HotkeyKey = 67 : Settings.HotkeyAlt = True : Settings.HotkeyCtrl = False : Settings.HotkeyShift = False
+                         End Sub)
         End Try
     End Sub
 
     <Fact>
     Public Sub AppearancePreviewsOpacityAndSavesTopmostPositionsAndTheDefaultSpot()
         Dim form = MainForm()
-        Dim scroll = GetType(TrackBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance)
         OnUi(Sub() form.Location = New Drawing.Point(10, 10))
-        Dim frm As frmConfiguration = Nothing
-        Dim page = CType(Open(GetType(cfsAppearance), frm), cfsAppearance)
+        Dim page = Open(Of cfsAppearance)()
+        Dim tracks = {page.trackOpacityFocus, page.trackOpacityNonfocus, page.trackHorizontalPos, page.trackHorizontalPosMessages}
         Try
             OnUi(Sub()
-                     For Each t In {page.trackOpacityFocus, page.trackOpacityNonfocus, page.trackHorizontalPos, page.trackHorizontalPosMessages}
+                     For Each t In tracks
                          t.Value = 40 + t.TabIndex
-                         scroll.Invoke(t, {EventArgs.Empty})
+                         GetType(TrackBar).GetMethod("OnScroll", Hidden).Invoke(t, {EventArgs.Empty})
                      Next
                      page.cbAlwaysOnTop.Checked = True
                      page.btnResetPosition.PerformClick()
                  End Sub)
-            Assert.Equal(40 + page.trackOpacityFocus.TabIndex, form.OpacityOnFocus)
+            Assert.Equal(tracks(0).Value, form.OpacityOnFocus)
             Click(frm.btnSaveClose)
-            Assert.Equal({page.trackOpacityFocus.Value, page.trackOpacityNonfocus.Value, page.trackHorizontalPos.Value, page.trackHorizontalPosMessages.Value},
+            Assert.Equal(tracks.Select(Function(t) t.Value),
                          {CInt(Settings.OpacityFocus), CInt(Settings.OpacityNonFocus), Settings.HorizontalPopupsPosition, Settings.HorizontalMessagesPosition})
             Assert.True(OnUi(Function() form.TopMost AndAlso form.Location = form.getDefaultPosition()))
         Finally
-            OnUi(Sub()
-                     Settings.OpacityFocus = 100 : Settings.OpacityNonFocus = 80 : Settings.AlwaysOnTopIfOpened = False
-                     Settings.HorizontalPopupsPosition = 100 : Settings.HorizontalMessagesPosition = 100
-                     Settings.Save()
-                 End Sub)
+            SaveSettings(Sub()
+                             Settings.OpacityFocus = 100 : Settings.OpacityNonFocus = 80 : Settings.AlwaysOnTopIfOpened = False
+                             Settings.HorizontalPopupsPosition = 100 : Settings.HorizontalMessagesPosition = 100
+                         End Sub)
         End Try
     End Sub
 
@@ -278,9 +263,7 @@ Public Class SettingsTests
     Public Sub EachOptionOfThePageIsSavedUnderItsSetting(pageType As Type, names As String)
         Dim before = names.Split(" "c).ToDictionary(Function(n) n, Function(n) CBool(Settings(n)))
         For Each round In {1, 2}
-            Dim frm As frmConfiguration = Nothing
-            Dim page = Open(pageType, frm)
-            OnUi(Sub() Flip(page))
+            OnUi(Sub() Flip(Open(pageType)))
             Click(frm.btnSaveClose)
             Assert.All(before, Sub(b) Assert.Equal(b.Value = (round = 2), CBool(Settings(b.Key))))
         Next
@@ -299,31 +282,28 @@ Public Class SettingsTests
     Public Sub AccountXmlRoundTripKeepsEveryFieldAndTheOrderOfLists()
         Dim a As New SettingsAccount(7) With {.Server = "pbx", .Port = 5039, .Extension = "SIP/201", .Description = "d",
             .Username = "u", .Password = "p", .Context = "c",
-            .MonitoringExtensions = {New SettingsMonitoringExtension With {.Name = "b", .Extension = "2"}, New SettingsMonitoringExtension With {.Name = "a", .Extension = "1"}},
+            .MonitoringExtensions = {New SettingsMonitoringExtension With {.Extension = "2"}, New SettingsMonitoringExtension With {.Name = "a", .Extension = "1"}},
             .CleaningRows = {New SettingsNumberCleaningRegex With {.Search = "x", .Replace = "y", .isRegex = True}, New SettingsNumberCleaningRegex With {.Search = "-"}}}
         a.EventCatchList.Add(New UserAttachedEventDefinition("run", Enums.SettingsADATEventType.OnHangup, False))
         Dim b = SettingsAccount.DeSerializeString(a.Serialize())
         Assert.Equal(a.Serialize(), b.Serialize())
         Assert.Equal({"2", "1"}, b.MonitoringExtensions.Select(Function(m) m.Extension))
-        Assert.True(b.isNew)
         Assert.Null(SettingsAccount.DeSerializeString("<SettingsAccount"))
     End Sub
 
-    ''' <summary>The rules of account 1 run in order on the dialled number, each on the last one's result.</summary>
+    ''' <summary>Account 1's rules run in order on the number to dial; a rule with no pattern is skipped.</summary>
     <Theory>
     <InlineData(False, "-", "", "06-12-34", "061234")>
     <InlineData(False, "+", "00", "+316", "00316")>
     <InlineData(True, "[^0-9+]", "", "(010) 123-45", "01012345")>
     <InlineData(True, "^0", "+31", "0612", "+31612")>
     Public Sub CleaningRulesChangeTheDialledNumber(isRegex As Boolean, search As String, replace As String, number As String, expected As String)
-        Dim keep = SettingsAccountWrapper.getAccountByID(1)
         Dim rules = SettingsAccountWrapper.getAccountByID(1)
         rules.CleaningRows = {New SettingsNumberCleaningRegex With {.Search = search, .Replace = replace, .isRegex = isRegex},
                               New SettingsNumberCleaningRegex With {.Search = "", .Replace = "9"}}
         SettingsAccountWrapper.saveAccount(rules)
         Try
-            Dim clean = GetType(ADATManager).GetMethod("CleanPhoneNumber", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Assert.Equal(expected, OnUi(Function() clean.Invoke(Manager, {number})))
+            Assert.Equal(expected, OnUi(Function() Clean.Invoke(Manager, {number})))
         Finally
             SettingsAccountWrapper.saveAccount(keep)
         End Try

@@ -33,7 +33,11 @@ Friend Module TheProgram
                 .Password = AmiSecret, .Extension = "201", .Context = "from-internal"})
             If seed IsNot Nothing Then seed(Settings)
             Settings.Save()
-            uiThread = New Thread(Sub() ADAT.My.MyApplication.Main(If(args, New String() {})))
+            ' The stand-in stops when the program ends (Close now).
+            uiThread = New Thread(Sub()
+                                      ADAT.My.MyApplication.Main(If(args, New String() {}))
+                                      If Not ami.HasExited Then ami.Kill()
+                                  End Sub)
             uiThread.SetApartmentState(ApartmentState.STA)
             uiThread.IsBackground = True
             uiThread.Start()
@@ -48,6 +52,7 @@ Friend Module TheProgram
         Dim info As New ProcessStartInfo("mono", String.Format("""{0}"" {1} {2} {3} 300 1500", exe, AmiPort, AmiUser, AmiSecret))
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
+        info.RedirectStandardError = True
         ami = Process.Start(info)
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not ami.HasExited Then ami.Kill()
         ami.StandardOutput.ReadLine()
