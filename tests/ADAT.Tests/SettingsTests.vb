@@ -255,6 +255,30 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' D12: with unsaved changes the link asks first. Cancel neither saves nor opens; Yes saves, then
+    ''' hands the user.config folder to the shell (Mono 6.8's shell-execute refuses every target here).
+    ''' </summary>
+    <Fact>
+    Public Sub ConfigurationLocationLinkOffersToSaveBeforeOpeningTheFolder()
+        Dim before = Settings.DefaultBalloonTimeout
+        Try
+            For Each answer In {"Cancel", "Yes"}
+                OnUi(Sub() Open(Of cfsBehavior)().nudDefaultBalloonTimeoutSetting.Value = before + 1)
+                Dim link = Threading.Tasks.Task.Run(Sub() OnUi(Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", Hidden).Invoke(frm.lblConfigFile, {New LinkLabelLinkClickedEventArgs(Nothing, MouseButtons.Left)})))
+                WaitFor(Function() OnUi(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType().Name = "MessageBoxForm")))
+                OnUi(Sub() Application.OpenForms.Cast(Of Form).First(Function(f) f.GetType().Name = "MessageBoxForm").Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = answer).PerformClick())
+                Dim refused = Record.Exception(Sub() link.Wait(15000))
+                While refused?.InnerException IsNot Nothing : refused = refused.InnerException : End While
+                Assert.True(refused Is Nothing OrElse TypeOf refused Is ComponentModel.Win32Exception, refused?.ToString())
+                Assert.Equal(If(answer = "Yes", before + 1, before), Settings.DefaultBalloonTimeout)
+            Next
+        Finally
+            Click(frm.btnCancel)
+            SaveSettings(Sub() Settings.DefaultBalloonTimeout = before)
+        End Try
+    End Sub
+
     ''' <summary>Every box of the page is flipped (and the other radio button chosen), saved, and flipped back.</summary>
     <Theory>
     <InlineData(GetType(cfsBehavior), "AutoConnectOnCalling AutoReconnectOnFailure AutoConnectOnStartup AutoPickupOnDial PopupBLFonAcitivity")>
