@@ -126,8 +126,7 @@ Public Class CallLogTests
         Dim before = clip()
         For Each answer In {"Cancel", "OK"}
             log.BeginInvoke(New Action(Sub() log.cmiExportSelectedToClipboardItem.PerformClick()))
-            WaitFor(Function() OnUi(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType().Name = "MessageBoxForm")))
-            OnUi(Sub() Application.OpenForms.Cast(Of Form).First(Function(f) f.GetType().Name = "MessageBoxForm").Controls.OfType(Of Button).First(Function(b) b.Text = answer).PerformClick())
+            ClickMessageBox(answer)
             If answer = "Cancel" Then
                 WaitFor(Function() OnUi(Function() log.lblSelectedCall.Text) = "Export cancelled")
                 Assert.Equal(before, clip())

@@ -266,8 +266,7 @@ Public Class SettingsTests
             For Each answer In {"Cancel", "Yes"}
                 OnUi(Sub() Open(Of cfsBehavior)().nudDefaultBalloonTimeoutSetting.Value = before + 1)
                 Dim link = Threading.Tasks.Task.Run(Sub() OnUi(Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", Hidden).Invoke(frm.lblConfigFile, {New LinkLabelLinkClickedEventArgs(Nothing, MouseButtons.Left)})))
-                WaitFor(Function() OnUi(Function() Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType().Name = "MessageBoxForm")))
-                OnUi(Sub() Application.OpenForms.Cast(Of Form).First(Function(f) f.GetType().Name = "MessageBoxForm").Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = answer).PerformClick())
+                ClickMessageBox(answer)
                 Dim refused = Record.Exception(Sub() link.Wait(15000))
                 While refused?.InnerException IsNot Nothing : refused = refused.InnerException : End While
                 Assert.True(refused Is Nothing OrElse TypeOf refused Is ComponentModel.Win32Exception, refused?.ToString())

@@ -91,6 +91,13 @@ Friend Module TheProgram
         MainForm().Invoke(a)
     End Sub
 
+    ''' <summary>Waits for the program's message box and clicks its button of that text.</summary>
+    Public Sub ClickMessageBox(button As String)
+        Dim box = Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+        WaitFor(Function() OnUi(Function() box() IsNot Nothing))
+        OnUi(Sub() box().Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = button).PerformClick())
+    End Sub
+
     Public Sub WaitFor(condition As Func(Of Boolean), Optional timeoutMs As Integer = 15000)
         Dim until As Date = Now.AddMilliseconds(timeoutMs)
         While Not condition()
