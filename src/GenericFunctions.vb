@@ -46,4 +46,16 @@ Public Class GenericFunctions
         Return ReturnValue
     End Function
 
+    ''' <summary>
+    ''' Hands a folder or address to the desktop, which opens it with its default handler.
+    ''' </summary>
+    Public Shared Sub openWithShell(ByVal target As String)
+        Try
+            Process.Start(target)
+        Catch ex As System.ComponentModel.Win32Exception When Type.GetType("Mono.Runtime") IsNot Nothing
+            ' Mono 6.8's shell-execute never runs xdg-open and refuses every folder and address.
+            Process.Start("xdg-open", """" & target & """")
+        End Try
+    End Sub
+
 End Class

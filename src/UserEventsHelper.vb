@@ -125,7 +125,7 @@ Public Class UserAttachedEventHelper
     Private Shared Sub executeProgram(ByVal path As String)
         Try
             If InStr(path, "|") = 0 Then
-                System.Diagnostics.Process.Start(path)
+                GenericFunctions.openWithShell(path)
             Else
                 ' something has been passed to the event to be sent as parameters
                 Dim str() As String = Split(path, "|")

@@ -125,7 +125,7 @@ Public Class cfsContacts
     Private Sub llContactsImportSpecificationLink_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llContactsImportSpecificationLink.LinkClicked
         ' Checked again so a click never starts a process with an empty target.
         If Not String.IsNullOrEmpty(My.Resources.URLContactFileSpecification) Then
-            System.Diagnostics.Process.Start(My.Resources.URLContactFileSpecification)
+            GenericFunctions.openWithShell(My.Resources.URLContactFileSpecification)
         End If
     End Sub
 

@@ -38,7 +38,7 @@ Public NotInheritable Class frmAbout
         ' An empty URL resource makes the click do nothing; otherwise the shell opens the URL with
         ' its default handler.
         If Not String.IsNullOrEmpty(My.Resources.URLCompanyURL) Then
-            Process.Start(My.Resources.URLCompanyURL)
+            GenericFunctions.openWithShell(My.Resources.URLCompanyURL)
         End If
     End Sub
 

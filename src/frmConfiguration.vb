@@ -307,14 +307,14 @@ Public Class frmConfiguration
             fiConfigFile = New IO.FileInfo(sPathConfigFile)
         End If
 
-        Process.Start(fiConfigFile.Directory.FullName)
+        GenericFunctions.openWithShell(fiConfigFile.Directory.FullName)
 
     End Sub
 
     Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         'open URL of site
         If Not String.IsNullOrEmpty(My.Resources.URLCompanyURL) Then
-            Process.Start(My.Resources.URLCompanyURL)
+            GenericFunctions.openWithShell(My.Resources.URLCompanyURL)
         End If
     End Sub
 

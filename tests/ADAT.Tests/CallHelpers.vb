@@ -27,6 +27,17 @@ Friend Module CallHelpers
         Return "/bin/sh|" & file & ".sh"
     End Function
 
+    ''' <summary>Puts first on PATH an xdg-open that appends its arguments to the returned file.</summary>
+    Public Function XdgOpenRecorder() As String
+        Dim file As String = Nothing, bin = IO.Path.Combine(DataFolder, "bin")
+        Recorder(file)
+        IO.Directory.CreateDirectory(bin)
+        IO.File.WriteAllText(IO.Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "exec /bin/sh " & file & ".sh ""$@""" & vbLf)
+        Process.Start("chmod", "+x " & bin & "/xdg-open").WaitForExit()
+        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(bin) Then Environment.SetEnvironmentVariable("PATH", bin & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return file
+    End Function
+
     Public Function Lines(file As String) As String()
         Return If(IO.File.Exists(file), IO.File.ReadAllLines(file), New String() {})
     End Function

@@ -87,17 +87,19 @@ Public Class CallTests
 
     <Fact>
     Public Sub UserEventsRunWithTheirPlaceholdersFilled()
-        Dim file As String = Nothing, uri = Recorder(file)
+        Dim file As String = Nothing, uri = Recorder(file), opened = XdgOpenRecorder()
         UseAccount(Sub(a) a.EventCatchList.AddRange({
             New ADAT.UserAttachedEventDefinition(uri & " connected %%DA%%.", OnAccountConnected),
             New ADAT.UserAttachedEventDefinition(uri & " ring %%OA%% %%OANAME%% %%DA%%", OnRing),
+            New ADAT.UserAttachedEventDefinition("http://127.0.0.1:8080/crm?caller=%%CALLERID%%", OnRing),
             New ADAT.UserAttachedEventDefinition(uri & " answer %%CALLERID%% %%OWNID%%", OnAnswered),
             New ADAT.UserAttachedEventDefinition(uri & " hangup %%OA%% %%DA%%", OnHangup)}))
         Disconnect()
         Connect()
         CallFrom300("201", "Carol")
-        WaitFor(Function() Lines(file).Length = 4)
+        WaitFor(Function() Lines(file).Length = 4 AndAlso Lines(opened).Length = 1)
         Assert.Equal({"connected .", "ring 300 Carol 201", "answer 300 201", "hangup 300 201"}, Lines(file))
+        Assert.Equal({"http://127.0.0.1:8080/crm?caller=300"}, Lines(opened))
     End Sub
 
     <Fact>

@@ -257,21 +257,21 @@ Public Class SettingsTests
 
     ''' <summary>
     ''' D12: with unsaved changes the link asks first. Cancel neither saves nor opens; Yes saves, then
-    ''' hands the user.config folder to the shell (Mono 6.8's shell-execute refuses every target here).
+    ''' hands the local user.config folder to the desktop (xdg-open under Mono).
     ''' </summary>
     <Fact>
     Public Sub ConfigurationLocationLinkOffersToSaveBeforeOpeningTheFolder()
-        Dim before = Settings.DefaultBalloonTimeout
+        Dim before = Settings.DefaultBalloonTimeout, opened = XdgOpenRecorder()
         Try
             For Each answer In {"Cancel", "Yes"}
                 OnUi(Sub() Open(Of cfsBehavior)().nudDefaultBalloonTimeoutSetting.Value = before + 1)
                 Dim link = Threading.Tasks.Task.Run(Sub() OnUi(Sub() GetType(LinkLabel).GetMethod("OnLinkClicked", Hidden).Invoke(frm.lblConfigFile, {New LinkLabelLinkClickedEventArgs(Nothing, MouseButtons.Left)})))
                 ClickMessageBox(answer)
-                Dim refused = Record.Exception(Sub() link.Wait(15000))
-                While refused?.InnerException IsNot Nothing : refused = refused.InnerException : End While
-                Assert.True(refused Is Nothing OrElse TypeOf refused Is ComponentModel.Win32Exception, refused?.ToString())
+                Assert.True(link.Wait(15000))
                 Assert.Equal(If(answer = "Yes", before + 1, before), Settings.DefaultBalloonTimeout)
             Next
+            WaitFor(Function() Lines(opened).Length > 0)
+            Assert.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), Lines(opened).Single())
         Finally
             Click(frm.btnCancel)
             SaveSettings(Sub() Settings.DefaultBalloonTimeout = before)
