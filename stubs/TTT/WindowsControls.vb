@@ -1,7 +1,9 @@
 ' Stand-in for the hotkey and clipboard helpers of TTT (the maker's own library), written for ADAT
-' from its callers. A global hotkey is a Windows service: here Register only records the state and
-' HotkeyPressed is never raised. getGlobalSelectedText returns the clipboard text instead of
-' copying the foreground application's selection.
+' from its callers. A global hotkey is a Windows service: here, while registered, a message filter
+' raises HotkeyPressed when the combination is pressed in any window of this program (Mono's X11
+' driver hands key-downs to filters, Alt combinations as WM_SYSKEYDOWN); other programs' key
+' presses are not seen. getGlobalSelectedText returns the clipboard text instead of copying the
+' foreground application's selection.
 Namespace TTT.WindowsControls
 
     Public Class HotkeyDefinition
@@ -41,6 +43,8 @@ Namespace TTT.WindowsControls
     End Class
 
     Public Class Hotkey
+        Implements IMessageFilter
+
         Public Event HotkeyPressed()
         Public Property Hotkey As HotkeyDefinition
         Public ReadOnly Property Registered As Boolean
@@ -51,13 +55,25 @@ Namespace TTT.WindowsControls
         End Sub
 
         Public Function Register() As Boolean
+            Unregister()
             _Registered = Hotkey IsNot Nothing AndAlso Hotkey.isValid
+            If _Registered Then Application.AddMessageFilter(Me)
             Return _Registered
         End Function
 
         Public Sub Unregister()
+            Application.RemoveMessageFilter(Me)
             _Registered = False
         End Sub
+
+        ' A key-down (WM_KEYDOWN, or WM_SYSKEYDOWN with Alt) of the key with exactly the registered
+        ' modifiers is taken as the hotkey and kept from the window, as Windows does.
+        Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+            If (m.Msg <> &H100 AndAlso m.Msg <> &H104) OrElse (m.WParam.ToInt32() And Keys.KeyCode) <> Hotkey.key Then Return False
+            If Control.ModifierKeys <> (If(Hotkey.ModifierControl, Keys.Control, 0) Or If(Hotkey.ModifierAlt, Keys.Alt, 0) Or If(Hotkey.ModifierShift, Keys.Shift, 0)) Then Return False
+            RaiseEvent HotkeyPressed()
+            Return True
+        End Function
 
         ' Waits (up to half a second) until the user lets go of the hotkey's modifier keys.
         Public Sub PreReleaseHotkeyKeys()

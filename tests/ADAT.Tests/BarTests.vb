@@ -43,10 +43,32 @@ Public Class BarTests
         Return Ui(Function() form.Visible AndAlso CBool(Type.GetType("System.Windows.Forms.Hwnd, System.Windows.Forms").GetMethod("ObjectFromHandle").Invoke(Nothing, {form.Handle}).Mapped))
     End Function
 
+    Private Declare Function XOpenDisplay Lib "libX11" (name As IntPtr) As IntPtr
+    Private Declare Function XKeysymToKeycode Lib "libX11" (display As IntPtr, keysym As IntPtr) As Byte
+    Private Declare Function XSendEvent Lib "libX11" (display As IntPtr, window As IntPtr, propagate As Boolean, mask As IntPtr, e As Long()) As Integer
+    Private Declare Function XCloseDisplay Lib "libX11" (display As IntPtr) As Integer
+
+    ''' <summary>Presses the keys (X keysyms) together on the bar's X window, as a user's key presses reach the program.</summary>
+    Private Sub PressKeys(ParamArray keysyms As Integer())
+        Dim display = XOpenDisplay(IntPtr.Zero)
+        Dim window = Ui(Function() form.Handle)
+        ' KeyPress (2, mask 1) of each key, then KeyRelease (3, mask 2) in reverse. An XKeyEvent in
+        ' longs: type, serial, send_event, display, window, root, subwindow, time, x y, x_root y_root,
+        ' state keycode, same_screen.
+        For Each type In {2, 3}
+            For Each sym In If(type = 2, keysyms, keysyms.Reverse())
+                Dim e(23) As Long
+                e(0) = type : e(3) = display.ToInt64() : e(4) = window.ToInt64() : e(10) = CLng(XKeysymToKeycode(display, sym)) << 32 : e(11) = 1
+                XSendEvent(display, window, True, type - 1, e)
+            Next
+        Next
+        XCloseDisplay(display)
+    End Sub
+
     <Fact>
     Public Sub HotkeyFollowsTheSettingsAndShowsOrDialsTheSelection()
-        ' The stand-in records the registration; the OS would raise HotkeyPressed on the UI thread.
-        Dim press = Sub() Ui(Function() CType(hk.GetType().GetField("HotkeyPressedEvent", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hk), [Delegate]).DynamicInvoke())
+        ' Control_L, Alt_L, F9
+        Dim press = Sub() PressKeys(&HFFE3, &HFFE9, &HFFC6)
         Assert.True(hk.Registered AndAlso hk.Hotkey.key = Keys.C AndAlso hk.Hotkey.ModifierAlt)
         Dim dialled As String = Nothing
         Dim phone = TheProgram.Phone()
@@ -58,7 +80,7 @@ Public Class BarTests
             OnUi(Sub() Clipboard.SetText("0612345"))
             Ui(Sub() manager.HideADAT())
             press()
-            Assert.True(Shown() AndAlso Ui(Function() tb.Text) = "0612345")
+            WaitFor(Function() Shown() AndAlso Ui(Function() tb.Text) = "0612345")
             ' CleanPhoneNumber fails without a Dial Transform row (job A1).
             Dim a = ADAT.SettingsAccountWrapper.getAccount(0)
             a.CleaningRows = {New ADAT.SettingsNumberCleaningRegex With {.Search = " ", .Replace = ""}}
