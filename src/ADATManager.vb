@@ -501,7 +501,7 @@ Public Class ADATManager
                 If rule.X Then
                     Try
                         Dim Cleaner As New Regex(rule.Y)
-                        DirtyPhoneNumber = Cleaner.Replace(DirtyPhoneNumber, rule.Z)
+                        DirtyPhoneNumber = Cleaner.Replace(DirtyPhoneNumber, If(rule.Z, ""))
                     Catch ex As Exception
                         mFormMessaging.ShowBalloon(BalloonType.WarningBalloon, "Problem when processing row [" + CStr(CurrentRule) + "]", "Problem cleaning phonenumber", "RXNC_" + CStr(CurrentRule), 15000)
                     End Try
@@ -1208,7 +1208,7 @@ Public Class ADATManager
     End Sub
 
     Private Sub adatCurrentStateManager_MonitoredExtensionStateChange(ByVal sender As Object, ByVal e As Events.StateManager.MonitoredExtensionStatusChangedEventArgs) Handles adatCurrentStateManager.MonitoredExtensionStateChanged
-        If e.EventType = Enums.StateManager.StatusChangedType.byDial Then
+        If e.EventType = Enums.StateManager.StatusChangedType.byDial OrElse e.EventType = Enums.StateManager.StatusChangedType.byHangup Then
             ' Update PanelFlash
             UpdateFlashPanel(e.AboutExtension)
         ElseIf e.EventType = Enums.StateManager.StatusChangedType.byNewState Then

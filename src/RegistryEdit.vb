@@ -81,7 +81,7 @@ Public Class RegistryEdit
          If ForCurrentUser Then
             CallToKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\Classes\")
          Else
-            CallToKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\", True)
+            CallToKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\")
          End If
          CallToKey = CallToKey.CreateSubKey("callto", Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
 

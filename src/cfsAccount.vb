@@ -409,7 +409,17 @@ Public Class cfsAccount
     ''' run the same path to flag the change and recheck the server.
     ''' </summary>
     Private Sub nudPortNumber_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles nudPortNumber.KeyPress
-        nudPortNumber_ValueChanged(sender, e)
+        ' Under Mono, reading Value while a port is typed rewrites the box with the same text, and
+        ' the next typed digit is then taken as no edit and lost. There the typed port becomes the
+        ' Value once the key has landed, which raises ValueChanged.
+        If Type.GetType("Mono.Runtime") Is Nothing Then
+            nudPortNumber_ValueChanged(sender, e)
+        Else
+            BeginInvoke(Sub()
+                            Dim port As Decimal = Val(nudPortNumber.Text)
+                            If port >= nudPortNumber.Minimum AndAlso port <= nudPortNumber.Maximum Then nudPortNumber.Value = port
+                        End Sub)
+        End If
     End Sub
 
     Private Sub nudPortNumber_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudPortNumber.ValueChanged

@@ -144,4 +144,23 @@ Public Class cfsContacts
     Private Sub cbDialAfterClick_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbDialAfterClick.CheckedChanged
         setChanged()
     End Sub
+
+    Private Sub btnContactsImportBrowse_Click(sender As System.Object, e As System.EventArgs) Handles btnContactsImportBrowse.Click
+        Dim ofd As OpenFileDialog = New OpenFileDialog()
+
+        ofd.Filter = My.Resources.TTSettingsFileDialogFilter
+        ' RestoreDirectory puts back the process working directory that the dialog would otherwise
+        ' change.
+        ofd.RestoreDirectory = True
+        ofd.Title = My.Resources.TTSettingsFileDialogTitle
+        ofd.Multiselect = False
+
+        ' Cancelling leaves both the path and the checkbox untouched.
+        If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            tbContactsImportURI.Text = ofd.FileName
+            ' Picking a file also turns on the startup import, which enables the text box and marks
+            ' the page changed.
+            cbImportContactsAtStartup.Checked = True
+        End If
+    End Sub
 End Class

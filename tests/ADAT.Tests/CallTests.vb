@@ -126,6 +126,7 @@ Public Class CallTests
         CallFrom300("201", "Dave")
         WaitFor(Function() ShowsIcon(row, 2))
         WaitFor(Function() ShowsIcon(row, 0))
+        WaitFor(Function() ShowsIcon(row, 3))
     End Sub
 
     <Fact>
@@ -230,8 +231,9 @@ Public Class CallRuleTests
     <InlineData("0201234567", "0201234567", "P||9")>
     <InlineData("020 123", "020 123", "R|([|")>
     Public Sub TheDialTransformRulesCleanTheNumberInTheirOrder(number As String, cleaned As String, ParamArray rules As String())
+        ' An empty Replace cell is saved as Nothing, as the account page does.
         UseAccount(Sub(a) a.CleaningRows = rules.Select(Function(r) r.Split({"|"c}, 3)).Select(Function(p) _
-            New ADAT.SettingsNumberCleaningRegex With {.isRegex = p(0) = "R", .Search = p(1), .Replace = p(2)}).ToArray())
+            New ADAT.SettingsNumberCleaningRegex With {.isRegex = p(0) = "R", .Search = p(1), .Replace = If(p(2) = "", Nothing, p(2))}).ToArray())
         Assert.Equal(cleaned, OnUi(Function() Invoke(Manager, "CleanPhoneNumber", number)))
     End Sub
 End Class

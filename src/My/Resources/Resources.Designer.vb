@@ -795,6 +795,18 @@ Namespace My.Resources
             End Get
         End Property
         
+        Friend ReadOnly Property TTSettingsFileDialogFilter() As String
+            Get
+                Return ResourceManager.GetString("TTSettingsFileDialogFilter", resourceCulture)
+            End Get
+        End Property
+        
+        Friend ReadOnly Property TTSettingsFileDialogTitle() As String
+            Get
+                Return ResourceManager.GetString("TTSettingsFileDialogTitle", resourceCulture)
+            End Get
+        End Property
+        
         Friend ReadOnly Property TTSettingsFrameCancel() As String
             Get
                 Return ResourceManager.GetString("TTSettingsFrameCancel", resourceCulture)
