@@ -103,6 +103,7 @@ Public Class IPConnectionChecker
     Private WithEvents m_thread As Thread
     Private WithEvents m_timer As New Windows.Forms.Timer
     Private WithEvents m_checker As Checker
+    Private m_result As Boolean
     Event Status(ByVal status As ADAT.Enums.ConnectionCheckStatus)
 
     ''' <summary>
@@ -119,9 +120,9 @@ Public Class IPConnectionChecker
     End Sub
 
     Private Sub m_timer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles m_timer.Tick
-        ' While the check thread runs, each tick reports Searching. Once the thread has ended, the
-        ' timer stops itself.
-        If m_thread.IsAlive Then
+        ' While the check thread runs, each tick reports Searching. Once the result is in or the
+        ' thread has ended, the timer stops itself.
+        If m_thread.IsAlive AndAlso Not m_result Then
             RaiseEvent Status(ADAT.Enums.ConnectionCheckStatus.Searching)
         Else
             m_timer.Stop()
@@ -129,8 +130,11 @@ Public Class IPConnectionChecker
     End Sub
 
     Private Sub m_checker_Status(ByVal status As ADAT.Enums.ConnectionCheckStatus) Handles m_checker.Status
-        ' Stops the timer so no further Searching is reported after the result.
-        m_timer.Stop()
+        ' Stops the timer so no further Searching is reported after the result. Mono's timer list
+        ' is not safe from this check thread (stopping it here can throw in Mono's timer code and end
+        ' the program), so there the next Tick stops it.
+        m_result = True
+        If Type.GetType("Mono.Runtime") Is Nothing Then m_timer.Stop()
         RaiseEvent Status(status)
     End Sub
 
