@@ -92,7 +92,17 @@ Public Class TaskBar
         'Find the taskbar - has to be "Shell_TrayWnd", this is probably
         'the same across all languages. The best way of finding other
         'window class names is with the Spy++ utility.
-        Dim lHwnd As IntPtr = User32.FindWindow(ClassName, Nothing)
+        Dim lHwnd As IntPtr
+        Try
+            lHwnd = User32.FindWindow(ClassName, Nothing)
+        Catch ex As EntryPointNotFoundException When Type.GetType("Mono.Runtime") IsNot Nothing
+            ' Mono has no Windows shell to ask: the taskbar is taken as the strip below the primary
+            ' screen's working area, so panels and messages still follow their settings.
+            Dim primary As Screen = Screen.PrimaryScreen
+            Position = TaskbarPosition.Bottom
+            Bounds = Rectangle.FromLTRB(primary.Bounds.Left, primary.WorkingArea.Bottom, primary.Bounds.Right, primary.Bounds.Bottom)
+            Return
+        End Try
 
         'API call to get the Taskbar position requires an appbardata
         'structure, and we have to specify it's size (in bytes) - otherwise
