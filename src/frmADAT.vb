@@ -13,6 +13,8 @@ Public Class frmADAT
     Private m_PhoneBook As ucPhoneBook = Nothing
     Private _allowStart As Boolean = False
     Private bWasConnectedBeforeNetworkLoss As Boolean = False
+    ''' <summary>Mono's Windows Forms, where some calls below take another way (each says why).</summary>
+    Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
 
 #Region "Initialization of components"
 
@@ -141,12 +143,10 @@ Public Class frmADAT
                 proposedNewLocation.Height = pnlADATbase.Height + m_PhoneBook.MinimumSize.Height
             End If
             proposedNewLocation.Width = e.CurrentList.Width
+            ResizeForm(proposedNewLocation)
         Else
-            proposedNewLocation.Height = pnlADATbase.Height
-            proposedNewLocation.Width = pnlADATbase.Width
             HidePhoneBookSuggestions()
         End If
-        ResizeForm(proposedNewLocation)
     End Sub
 
     Private Sub PhoneBook_ClickedItem(sender As Object, e As PhonebookClickEventArgs)
@@ -162,6 +162,15 @@ Public Class frmADAT
     ''' grows by 60 the spacer's screen Y moves down 60, so the new Y is the old Y minus 60.
     ''' </summary>
     Private Sub ResizeForm(x As Integer, y As Integer, width As Integer, height As Integer)
+        ' Under Mono the window manager answers size requests late, and may first push a form
+        ' that grows past the screen's edge back onto it; Mono then reads back older or pushed
+        ' places. So the new place is reckoned before the size changes and set after it.
+        If OnMono Then
+            Dim newTop As Integer = y + Me.Height - Math.Max(height, MinimumSize.Height)
+            Me.Size = New Size(width, height)
+            Me.Location = New Point(x, newTop)
+            Return
+        End If
         ' When you set the form's height the X and Y corner are moved
         ' to compensate for the height.
         ' So, the current X and Y must be remembered and calculated
@@ -216,6 +225,14 @@ Public Class frmADAT
         If Me.Manager.isConnected Then
             bWasConnectedBeforeNetworkLoss = True
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono maps the window as a normal one even when showThisForm made it Minimized before it
+    ''' existed (show on start off), and then takes it as minimised already: it is hidden instead.
+    ''' </summary>
+    Private Sub frmADAT_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        If Not Me.ShowInTaskbar AndAlso OnMono Then Me.Hide()
     End Sub
 
     Private Sub frmADAT_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
@@ -276,6 +293,9 @@ Public Class frmADAT
                 Me.Manager = Nothing
             End If
 
+            ' Mono does not dispose the menu before the process ends, and its finalizer then lays out
+            ' the text box after the display is gone (GDI+ InvalidParameter, exit status 255).
+            If OnMono Then Me.cmIconMenuStrip.Dispose()
             ' Execute final shutdown
             Application.Exit()
         Catch ex As Exception
@@ -404,6 +424,15 @@ Public Class frmADAT
         End If
     End Sub
 
+    ''' <summary>
+    ''' Whenever Mono updates the window's styles (Opacity, ShowInTaskbar, a rebuilt window) it
+    ''' rewrites the window's state (_NET_WM_STATE) without "always on top", and it skips setting
+    ''' an unchanged TopMost: so TopMost is set afresh.
+    ''' </summary>
+    Private Sub frmADAT_StyleChanged(sender As Object, e As EventArgs) Handles Me.StyleChanged
+        If OnMono AndAlso Me.TopMost Then Me.TopMost = False : Me.TopMost = True
+    End Sub
+
     Private Sub CloseNowToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CloseNowToolStripMenuItem.Click
         My.LogManager.WriteEntry("Received CloseNowToolStripMenuItem_Click() call.")
         RealShutdown()
@@ -431,6 +460,15 @@ Public Class frmADAT
 
     Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click
         Me.Manager.showAbout()
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a menu opened from the tray icon or the button takes Enter in the text box as a
+    ''' click on it (the menu closes, KeyPress never sees the Enter): a box holding text dials as
+    ''' Enter does. A mouse click in the box raises no Click there.
+    ''' </summary>
+    Private Sub cbDialToolStripTextBox_Click(sender As Object, e As EventArgs) Handles cbDialToolStripTextBox.Click
+        If OnMono AndAlso Me.cbDialToolStripTextBox.Text <> "" Then cbDialToolStripTextBox_KeyPress(sender, New KeyPressEventArgs(vbCr))
     End Sub
 
     Private Sub cbDialToolStripTextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cbDialToolStripTextBox.KeyPress
@@ -592,6 +630,15 @@ Public Class frmADAT
 #End Region
 
     ''' <summary>
+    ''' Windows scales MinimumSize with the form (AutoScaleMode.Font); Mono scales the form and its
+    ''' controls but not MinimumSize, so the bar came out wider than getDefaultPosition allowed for.
+    ''' </summary>
+    Protected Overrides Sub ScaleControl(factor As SizeF, specified As BoundsSpecified)
+        If OnMono Then Me.MinimumSize = Size.Round(New SizeF(MinimumSize.Width * factor.Width, MinimumSize.Height * factor.Height))
+        MyBase.ScaleControl(factor, specified)
+    End Sub
+
+    ''' <summary>
     ''' Puts the minimum-size bar flush with the bottom-right corner of the primary working area.
     ''' For example, a 1920x1040 working area gives (1606, 1004).
     ''' </summary>
@@ -647,8 +694,14 @@ Public Class frmADAT
         Me.tbPhoneNumber.Select(Me.tbPhoneNumber.Text.Length, Me.tbPhoneNumber.Text.Length)
     End Sub
 
+    ''' <summary>
+    ''' The form goes back to the bar alone, with the bar where it was. Left tall (on Windows its
+    ''' rest is see-through, under Mono it is drawn), setConfigLocation would put the tall form's
+    ''' top-left where the bar belongs.
+    ''' </summary>
     Private Sub HidePhoneBookSuggestions()
         m_PhoneBook.Visible = False
+        ResizeForm(Me.Left, Me.Top, pnlADATbase.Width, pnlADATbase.Height)
     End Sub
 
     Private Sub tbPhoneNumber_KeyDown(sender As Object, e As KeyEventArgs) Handles tbPhoneNumber.KeyDown

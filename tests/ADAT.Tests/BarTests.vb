@@ -128,7 +128,7 @@ Public Class BarTests
         End Try
     End Sub
 
-    ''' <summary>A stored position on a screen is used; (0,0) or one on no screen gives the bottom-right default.</summary>
+    ''' <summary>A stored position on a screen is used; (0,0) or one on no screen puts the whole bar in the working area's bottom-right corner.</summary>
     <Theory>
     <InlineData(200, 300, False)>
     <InlineData(0, 0, True)>
@@ -142,7 +142,7 @@ Public Class BarTests
                           End Function)
         Settings.MainformPosition = Drawing.Point.Empty
         OnUi(Sub() form.setConfigLocation())
-        Assert.Equal(If(isDefault, New Drawing.Point(area.Right - form.MinimumSize.Width, area.Bottom - form.MinimumSize.Height), New Drawing.Point(x, y)), placed)
+        Assert.Equal(If(isDefault, New Drawing.Point(area.Right - form.Width, area.Bottom - form.Height), New Drawing.Point(x, y)), placed)
     End Sub
 
     <Fact>

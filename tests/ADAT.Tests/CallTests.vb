@@ -48,6 +48,7 @@ Public Class CallTests
 
     <Theory>
     <InlineData("menu text box", "0205550102")>
+    <InlineData("Enter in the opened menu's box", "0205550103")>
     <InlineData("second launch", "0201234567")>
     <InlineData("flash panel", "202")>
     Public Sub EachWayOfDiallingOriginatesTheNumber(way As String, number As String)
@@ -59,6 +60,10 @@ Public Class CallTests
                  box.Text = number
                  Select Case way
                      Case "menu text box" : Invoke(box, "OnKeyPress", New KeyPressEventArgs(ChrW(13)))
+                     Case "Enter in the opened menu's box"
+                         Field(Of ContextMenuStrip)(MainForm(), "_cmIconMenuStrip").Show(0, 0)
+                         box.Select()
+                         Invoke(box, "ProcessDialogKey", Keys.Enter)
                      Case "second launch" : MainForm().StartupADAT(New ObjectModel.ReadOnlyCollection(Of String)({"callto://" & number & "/"}), False)
                      Case Else : Invoke(Field(Of Label)(row, "_lblName"), "OnClick", EventArgs.Empty)
                  End Select

@@ -73,7 +73,8 @@ Public Class PhonebookTests
             Assert.Equal("01715", OnUi(Function() tb.Text))
             OnUi(Sub() tb.Text = "o'b")
             press(Keys.Escape)
-            Assert.False(OnUi(Function() pb.Visible))
+            ' The form goes back to the bar alone, the bar where it was.
+            Assert.True(OnUi(Function() Not pb.Visible AndAlso form.Height < 60 AndAlso form.Bottom = bottom))
             OnUi(Sub() tb.Text = "golf")
             OnUi(Sub() Field(Of ToolStripMenuItem)(form, "_ConnectToolStripMenuItem").PerformClick())
             WaitFor(Function() manager.isConnected())

@@ -27,6 +27,8 @@ Friend Module TheProgram
             Settings.HasBeenUpgraded = True
             Settings.DatabaseFileLocation = DataFolder
             Settings.AutoConnectOnStartup = False
+            ' The tests use the bar shown, as "Show call window on startup" gives it.
+            Settings.ShowADATOnStart = True
             StartAmi()
             ADAT.SettingsAccountWrapper.saveAccount(New ADAT.SettingsAccount(1) With {
                 .Description = "Test", .Server = "127.0.0.1", .Port = AmiPort, .Username = AmiUser,
