@@ -28,6 +28,23 @@ Friend NotInheritable Class NativeMethods
     End Function
 #End Region
 
+#Region "libX11 (Mono)"
+    <DllImport("libX11")> _
+    Friend Shared Function XOpenDisplay(ByVal name As IntPtr) As IntPtr
+    End Function
+
+    ''' <summary>
+    ''' revertTo 2 (RevertToParent); time 0 (CurrentTime).
+    ''' </summary>
+    <DllImport("libX11")> _
+    Friend Shared Function XSetInputFocus(ByVal display As IntPtr, ByVal window As IntPtr, ByVal revertTo As Integer, ByVal time As IntPtr) As Integer
+    End Function
+
+    <DllImport("libX11")> _
+    Friend Shared Function XCloseDisplay(ByVal display As IntPtr) As Integer
+    End Function
+#End Region
+
 #Region "Kernel32"
     ''' <summary>
     ''' The ANSI entry point is paired with CharSet.Ansi, so strings are marshalled as ANSI.

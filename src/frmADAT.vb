@@ -471,6 +471,19 @@ Public Class frmADAT
         If OnMono AndAlso Me.cbDialToolStripTextBox.Text <> "" Then cbDialToolStripTextBox_KeyPress(sender, New KeyPressEventArgs(vbCr))
     End Sub
 
+    ''' <summary>
+    ''' Windows brings the program to the front when its tray menu opens; Mono does not, so while
+    ''' another program has the keyboard the dial box gets no keys. There the menu takes the X
+    ''' keyboard focus itself.
+    ''' </summary>
+    Private Sub cmIconMenuStrip_Opened(sender As Object, e As EventArgs) Handles cmIconMenuStrip.Opened
+        If OnMono AndAlso Form.ActiveForm Is Nothing Then
+            Dim display As IntPtr = NativeMethods.XOpenDisplay(IntPtr.Zero)
+            NativeMethods.XSetInputFocus(display, cmIconMenuStrip.Handle, 2, IntPtr.Zero)
+            NativeMethods.XCloseDisplay(display)
+        End If
+    End Sub
+
     Private Sub cbDialToolStripTextBox_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cbDialToolStripTextBox.KeyPress
         ' Enter in the menu text box dials what it holds. Handled keeps the carriage return from
         ' being treated as typed input.
