@@ -46,13 +46,16 @@ Public Class GenericFunctions
         Return ReturnValue
     End Function
 
+    ''' <summary>Mono's runtime, where some calls of the program take another way (each says why).</summary>
+    Public Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
     ''' <summary>
     ''' Hands a folder or address to the desktop, which opens it with its default handler.
     ''' </summary>
     Public Shared Sub openWithShell(ByVal target As String)
         Try
             Process.Start(target)
-        Catch ex As System.ComponentModel.Win32Exception When Type.GetType("Mono.Runtime") IsNot Nothing
+        Catch ex As System.ComponentModel.Win32Exception When OnMono
             ' Mono 6.8's shell-execute never runs xdg-open and refuses every folder and address.
             Process.Start("xdg-open", """" & target & """")
         End Try

@@ -134,7 +134,7 @@ Public Class IPConnectionChecker
         ' is not safe from this check thread (stopping it here can throw in Mono's timer code and end
         ' the program), so there the next Tick stops it.
         m_result = True
-        If Type.GetType("Mono.Runtime") Is Nothing Then m_timer.Stop()
+        If Not GenericFunctions.OnMono Then m_timer.Stop()
         RaiseEvent Status(status)
     End Sub
 

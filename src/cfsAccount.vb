@@ -412,7 +412,7 @@ Public Class cfsAccount
         ' Under Mono, reading Value while a port is typed rewrites the box with the same text, and
         ' the next typed digit is then taken as no edit and lost. There the typed port becomes the
         ' Value once the key has landed, which raises ValueChanged.
-        If Type.GetType("Mono.Runtime") Is Nothing Then
+        If Not GenericFunctions.OnMono Then
             nudPortNumber_ValueChanged(sender, e)
         Else
             BeginInvoke(Sub()

@@ -13,8 +13,6 @@ Public Class frmADAT
     Private m_PhoneBook As ucPhoneBook = Nothing
     Private _allowStart As Boolean = False
     Private bWasConnectedBeforeNetworkLoss As Boolean = False
-    ''' <summary>Mono's Windows Forms, where some calls below take another way (each says why).</summary>
-    Private Shared ReadOnly OnMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
 
 #Region "Initialization of components"
 
@@ -165,7 +163,7 @@ Public Class frmADAT
         ' Under Mono the window manager answers size requests late, and may first push a form
         ' that grows past the screen's edge back onto it; Mono then reads back older or pushed
         ' places. So the new place is reckoned before the size changes and set after it.
-        If OnMono Then
+        If GenericFunctions.OnMono Then
             Dim newTop As Integer = y + Me.Height - Math.Max(height, MinimumSize.Height)
             Me.Size = New Size(width, height)
             Me.Location = New Point(x, newTop)
@@ -232,7 +230,7 @@ Public Class frmADAT
     ''' existed (show on start off), and then takes it as minimised already: it is hidden instead.
     ''' </summary>
     Private Sub frmADAT_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        If Not Me.ShowInTaskbar AndAlso OnMono Then Me.Hide()
+        If Not Me.ShowInTaskbar AndAlso GenericFunctions.OnMono Then Me.Hide()
     End Sub
 
     Private Sub frmADAT_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
@@ -295,7 +293,7 @@ Public Class frmADAT
 
             ' Mono does not dispose the menu before the process ends, and its finalizer then lays out
             ' the text box after the display is gone (GDI+ InvalidParameter, exit status 255).
-            If OnMono Then Me.cmIconMenuStrip.Dispose()
+            If GenericFunctions.OnMono Then Me.cmIconMenuStrip.Dispose()
             ' Execute final shutdown
             Application.Exit()
         Catch ex As Exception
@@ -430,7 +428,7 @@ Public Class frmADAT
     ''' an unchanged TopMost: so TopMost is set afresh.
     ''' </summary>
     Private Sub frmADAT_StyleChanged(sender As Object, e As EventArgs) Handles Me.StyleChanged
-        If OnMono AndAlso Me.TopMost Then Me.TopMost = False : Me.TopMost = True
+        If GenericFunctions.OnMono AndAlso Me.TopMost Then Me.TopMost = False : Me.TopMost = True
     End Sub
 
     Private Sub CloseNowToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CloseNowToolStripMenuItem.Click
@@ -468,7 +466,7 @@ Public Class frmADAT
     ''' Enter does. A mouse click in the box raises no Click there.
     ''' </summary>
     Private Sub cbDialToolStripTextBox_Click(sender As Object, e As EventArgs) Handles cbDialToolStripTextBox.Click
-        If OnMono AndAlso Me.cbDialToolStripTextBox.Text <> "" Then cbDialToolStripTextBox_KeyPress(sender, New KeyPressEventArgs(vbCr))
+        If GenericFunctions.OnMono AndAlso Me.cbDialToolStripTextBox.Text <> "" Then cbDialToolStripTextBox_KeyPress(sender, New KeyPressEventArgs(vbCr))
     End Sub
 
     ''' <summary>
@@ -477,7 +475,7 @@ Public Class frmADAT
     ''' keyboard focus itself.
     ''' </summary>
     Private Sub cmIconMenuStrip_Opened(sender As Object, e As EventArgs) Handles cmIconMenuStrip.Opened
-        If OnMono AndAlso Form.ActiveForm Is Nothing Then
+        If GenericFunctions.OnMono AndAlso Form.ActiveForm Is Nothing Then
             Dim display As IntPtr = NativeMethods.XOpenDisplay(IntPtr.Zero)
             NativeMethods.XSetInputFocus(display, cmIconMenuStrip.Handle, 2, IntPtr.Zero)
             NativeMethods.XCloseDisplay(display)
@@ -647,7 +645,7 @@ Public Class frmADAT
     ''' controls but not MinimumSize, so the bar came out wider than getDefaultPosition allowed for.
     ''' </summary>
     Protected Overrides Sub ScaleControl(factor As SizeF, specified As BoundsSpecified)
-        If OnMono Then Me.MinimumSize = Size.Round(New SizeF(MinimumSize.Width * factor.Width, MinimumSize.Height * factor.Height))
+        If GenericFunctions.OnMono Then Me.MinimumSize = Size.Round(New SizeF(MinimumSize.Width * factor.Width, MinimumSize.Height * factor.Height))
         MyBase.ScaleControl(factor, specified)
     End Sub
 

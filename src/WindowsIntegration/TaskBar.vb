@@ -95,7 +95,7 @@ Public Class TaskBar
         Dim lHwnd As IntPtr
         Try
             lHwnd = User32.FindWindow(ClassName, Nothing)
-        Catch ex As EntryPointNotFoundException When Type.GetType("Mono.Runtime") IsNot Nothing
+        Catch ex As EntryPointNotFoundException When GenericFunctions.OnMono
             ' Mono has no Windows shell to ask: the taskbar is taken as the strip below the primary
             ' screen's working area, so panels and messages still follow their settings.
             Dim primary As Screen = Screen.PrimaryScreen
