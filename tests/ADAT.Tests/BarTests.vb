@@ -43,14 +43,12 @@ Public Class BarTests
         Return Ui(Function() form.Visible AndAlso CBool(Type.GetType("System.Windows.Forms.Hwnd, System.Windows.Forms").GetMethod("ObjectFromHandle").Invoke(Nothing, {form.Handle}).Mapped))
     End Function
 
-    Private Declare Function XOpenDisplay Lib "libX11" (name As IntPtr) As IntPtr
     Private Declare Function XKeysymToKeycode Lib "libX11" (display As IntPtr, keysym As IntPtr) As Byte
     Private Declare Function XSendEvent Lib "libX11" (display As IntPtr, window As IntPtr, propagate As Boolean, mask As IntPtr, e As Long()) As Integer
-    Private Declare Function XCloseDisplay Lib "libX11" (display As IntPtr) As Integer
 
     ''' <summary>Presses the keys (X keysyms) together on the bar's X window, as a user's key presses reach the program.</summary>
     Private Sub PressKeys(ParamArray keysyms As Integer())
-        Dim display = XOpenDisplay(IntPtr.Zero)
+        Dim display = ADAT.NativeMethods.XOpenDisplay(IntPtr.Zero)
         Dim window = Ui(Function() form.Handle)
         ' KeyPress (2, mask 1) of each key, then KeyRelease (3, mask 2) in reverse. An XKeyEvent in
         ' longs: type, serial, send_event, display, window, root, subwindow, time, x y, x_root y_root,
@@ -62,7 +60,7 @@ Public Class BarTests
                 XSendEvent(display, window, True, type - 1, e)
             Next
         Next
-        XCloseDisplay(display)
+        ADAT.NativeMethods.XCloseDisplay(display)
     End Sub
 
     <Fact>
