@@ -102,6 +102,9 @@ Public Class frmADAT
     End Property
 
     Private Sub frmADAT_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' Mono raises Load again when showThisForm's ShowInTaskbar rebuilds the window of a hidden
+        ' or minimised bar; the start-up work below runs once, as on Windows.
+        If GenericFunctions.OnMono AndAlso m_MonitorLocationChanges Then Return
         ' allowStart must be set to True before the form loads, or the form closes itself.
         If Not Me.allowStart Then
             Me.Close()

@@ -299,6 +299,14 @@ Public Class frmConfiguration
         ' user folder, and the right button opens the roaming one.
         Dim sPathConfigFile As String = System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.PerUserRoamingAndLocal).FilePath
         Dim sPathConfigRoamingFile As String = System.Configuration.ConfigurationManager.OpenExeConfiguration(System.Configuration.ConfigurationUserLevel.PerUserRoaming).FilePath
+        ' Mono's settings provider keeps user.config in folders of its own, not the ones
+        ' ConfigurationManager names; its paths are read from the provider.
+        If GenericFunctions.OnMono Then
+            Dim monoProvider As Type = GetType(System.Configuration.LocalFileSettingsProvider).Assembly.GetType("System.Configuration.CustomizableFileSettingsProvider")
+            Dim internalStatic As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static
+            sPathConfigFile = monoProvider.GetProperty("UserLocalFullPath", internalStatic).GetValue(Nothing)
+            sPathConfigRoamingFile = monoProvider.GetProperty("UserRoamingFullPath", internalStatic).GetValue(Nothing)
+        End If
         Dim fiConfigFile As IO.FileInfo
 
         If e.Button = Windows.Forms.MouseButtons.Right Then

@@ -124,6 +124,7 @@ Public Class CallTests
         Disconnect()
     End Sub
 
+    ''' <summary>The row follows the call (idle, ringing, in call, idle); showing the minimised (or hidden at start) bar again, as a tray click does, leaves that state.</summary>
     <Fact>
     Public Sub TheFlashPanelShowsAMonitoredExtensionAndFollowsItsCalls()
         Dim row = Monitor("300")
@@ -134,6 +135,13 @@ Public Class CallTests
         WaitFor(Function() ShowsIcon(row, 2))
         WaitFor(Function() ShowsIcon(row, 0))
         WaitFor(Function() ShowsIcon(row, 3))
+        ' Mono leaves the minimised form out of OpenForms, so MainForm() is not asked meanwhile.
+        Dim form = MainForm(), m = Manager
+        form.Invoke(Sub() form.showThisForm(False))
+        form.Invoke(Sub() m.ShowADAT())
+        OnUi(Sub() Application.DoEvents())
+        Dim rows = Field(Of ListView)(Field(Of ADAT.frmFlashPanel)(Manager, "_mPanelFlash"), "_ListView1").Controls
+        Assert.True(OnUi(Function() rows.Contains(row)) AndAlso ShowsIcon(row, 3))
     End Sub
 
     <Fact>

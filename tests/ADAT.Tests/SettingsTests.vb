@@ -271,7 +271,9 @@ Public Class SettingsTests
                 Assert.Equal(If(answer = "Yes", before + 1, before), Settings.DefaultBalloonTimeout)
             Next
             WaitFor(Function() Lines(opened).Length > 0)
-            Assert.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), Lines(opened).Single())
+            ' The folder holds the user.config that Yes saved to.
+            Dim saved = XDocument.Load(IO.Path.Combine(Lines(opened).Single(), "user.config")).Descendants("setting").Single(Function(s) s.Attribute("name").Value = "DefaultBalloonTimeout")
+            Assert.Equal(CStr(before + 1), saved.Value.Trim())
         Finally
             Click(frm.btnCancel)
             SaveSettings(Sub() Settings.DefaultBalloonTimeout = before)
