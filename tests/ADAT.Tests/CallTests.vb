@@ -140,7 +140,7 @@ Public Class CallTests
         form.Invoke(Sub() form.showThisForm(False))
         form.Invoke(Sub() m.ShowADAT())
         OnUi(Sub() Application.DoEvents())
-        Dim rows = Field(Of ListView)(Field(Of ADAT.frmFlashPanel)(Manager, "_mPanelFlash"), "_ListView1").Controls
+        Dim rows = Field(Of ListView)(Field(Of ADAT.frmFlashPanel)(m, "_mPanelFlash"), "_ListView1").Controls
         Assert.True(OnUi(Function() rows.Contains(row)) AndAlso ShowsIcon(row, 3))
     End Sub
 
