@@ -8,6 +8,7 @@ Public Class frmADAT
     Private WithEvents Manager As ADATManager
     Private m_baseformHeight As Integer = 30
     Private m_MonitorLocationChanges As Boolean = False
+    Private m_PlaceWhenShown As Point?
     Private m_opacityOnFocus As Integer
     Private m_opacityOnNonFocus As Integer
     Private m_PhoneBook As ucPhoneBook = Nothing
@@ -549,6 +550,7 @@ Public Class frmADAT
     Const WS_SYSMENU As Integer = &H80000
     Const WS_VISIBLE As Integer = &H10000000
     Const CS_DBLCLKS As Integer = &H8
+    Const WM_WINDOWPOSCHANGED As Integer = &H47
 
     'Startposition
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
@@ -625,6 +627,32 @@ Public Class frmADAT
     End Sub
 
     Private Sub frmADAT_LocationChanged(sender As Object, e As EventArgs) Handles Me.LocationChanged
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a hidden form's window leaves the window manager's care. Shown again, it is put
+    ''' in a new frame that the window manager makes at the screen's corner and then moves to the
+    ''' form's place. Mono reads the form's Location from that frame in the next
+    ''' WM_WINDOWPOSCHANGED after the show, may read it before the move, (0,0), and keeps it. So
+    ''' the place the form was shown at is set again with that message, unless the form has been
+    ''' moved or sized since (without a window manager no such read comes).
+    ''' </summary>
+    Protected Overrides Sub SetVisibleCore(value As Boolean)
+        MyBase.SetVisibleCore(value)
+        If GenericFunctions.OnMono AndAlso Me.Visible Then m_PlaceWhenShown = Me.Location
+    End Sub
+
+    Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
+        m_PlaceWhenShown = Nothing
+        MyBase.SetBoundsCore(x, y, width, height, specified)
+    End Sub
+
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        MyBase.WndProc(m)
+        If m.Msg = WM_WINDOWPOSCHANGED AndAlso m_PlaceWhenShown.HasValue Then
+            Me.Location = m_PlaceWhenShown.Value
+            m_PlaceWhenShown = Nothing
+        End If
     End Sub
 
     Private Sub frmADAT_Resize(sender As Object, e As EventArgs) Handles Me.Resize
