@@ -94,7 +94,7 @@ Public Class ADATConnection
 
         If (TypeOf (obj) Is ADATConnection) Then
             Dim otherConnection As ADATConnection = CType(obj, ADATConnection)
-            If (otherConnection.Server.Equals(Me.Server, StringComparison.CurrentCultureIgnoreCase) AndAlso otherConnection.Port = Me.Port) Then
+            If (String.Equals(otherConnection.Server, Me.Server, StringComparison.CurrentCultureIgnoreCase) AndAlso otherConnection.Port = Me.Port) Then
                 Return True
             End If
             Return False
