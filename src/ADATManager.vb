@@ -174,7 +174,6 @@ Public Class ADATManager
         If (Me.TTTHotKey IsNot Nothing) Then
             Me.TTTHotKey.Unregister()
             Me.TTTHotKey.Hotkey = New TTT.WindowsControls.HotkeyDefinition(My.Settings.HotkeyKey, My.Settings.HotkeyCtrl, My.Settings.HotkeyAlt, My.Settings.HotkeyShift)
-            Me.TTTHotKey.Register()
         Else
             Me.TTTHotKey = New Hotkey(strProductName + " Call Hotkey", New TTT.WindowsControls.HotkeyDefinition(My.Settings.HotkeyKey, My.Settings.HotkeyCtrl, My.Settings.HotkeyAlt, My.Settings.HotkeyShift))
         End If
@@ -475,6 +474,7 @@ Public Class ADATManager
                 ' This waits up to the 30 s originate timeout for the response.
                 retval = Me.adatAsteriskConnection.SendAction(originateAction, originateAction.Timeout) 'Wait 30 seconds
                 retval_text = retval.ToString
+                Return True
             Catch ex As Exception
                 Return False
             End Try
@@ -1331,7 +1331,7 @@ Public Class ADATManager
             ' unanswered calls do not fire it. This depends on adatCallLogger, which stays Nothing
             ' when the database could not be opened.
             If e.CallDirection = Enums.StateManager.CallDirection.callIn Then
-                If Me.adatCallLogger.callHasUpEvent(ownExtensionHangupEvent.UniqueId) Then
+                If Me.adatCallLogger IsNot Nothing AndAlso Me.adatCallLogger.callHasUpEvent(ownExtensionHangupEvent.UniqueId) Then
                     Dim acc As SettingsAccount = SettingsAccountWrapper.getAccountByConnection(New ADATConnection(ownExtensionHangupEvent.Source.Hostname, ownExtensionHangupEvent.Source.Port))
                     Dim parameters As UserAttachedEventParameters = BuildEventParameters(ownExtensionHangupEvent)
                     HandleUserAttachedEvents(SettingsADATEventType.OnHangup, acc, parameters)
@@ -1379,12 +1379,12 @@ Public Class ADATManager
 
         ' Provide the parameters for the UAevent
         Dim otherExtension As CallLeg
-        Dim ds As DataSet = adatCallLogger.findDialByAsteriskID(UniqueId)
+        Dim ds As DataSet = adatCallLogger?.findDialByAsteriskID(UniqueId)
 
         otherExtension = Nothing
         ' The other party comes from the first logged dial row with this Asterisk unique id.
         ' Without a row it stays Nothing. The time of the event is filled in by the callers.
-        If ds.Tables(0) IsNot Nothing AndAlso ds.Tables(0).Rows.Count > 0 Then
+        If ds?.Tables(0) IsNot Nothing AndAlso ds.Tables(0).Rows.Count > 0 Then
             Dim row As DataRow = ds.Tables(0).Rows(0)
             otherExtension = New CallLeg(
                 cDatabase.dStr(row("callerID"), "", "", False),
