@@ -184,6 +184,7 @@ Public Class AsteriskHistoryItem
     ''' </summary>
     Public Function copy() As AsteriskHistoryItem
         Dim newItem As New AsteriskHistoryItem()
+        newItem.CallType = CallType
         newItem.CallChannel = CallChannel
         newItem.CallDestination = CallDestination
         newItem.CallDestinationName = CallDestinationName
