@@ -7,6 +7,10 @@ Public Class FormCallLog
     Private _BackgroundWorkerInProgress As Boolean = False
     Private _bgwExportMission As RowExportMission = RowExportMission.Undefined
     Private _bgwExportSelection As RowExportSelection = RowExportSelection.Undefined
+    Private ReadOnly _icoCalledIn As New Icon(My.Resources.ico_Log_CalledIn, 16, 16)
+    Private ReadOnly _icoCalledOut As New Icon(My.Resources.ico_Log_CalledOut, 16, 16)
+    Private ReadOnly _icoMissingIn As New Icon(My.Resources.ico_Log_MissingIn, 16, 16)
+    Private ReadOnly _icoMissingOut As New Icon(My.Resources.ico_Log_MissingOut, 16, 16)
 
     Private Sub frmCallLog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         InitializeForm()
@@ -153,26 +157,26 @@ Public Class FormCallLog
             End If
 
             Try
-                iCell.ToolTipText = CStr(dgvCallLog.Rows(row).Cells("gvcCallStatusText").Value)
+                iCell.ToolTipText = Convert.ToString(dgvCallLog.Rows(row).Cells("gvcCallStatusText").Value)
                 ' IDs 1, 3 and 4 show CalledIn, IDs 5, 6 and 7 show CalledOut, 2 shows MissingIn
                 ' and 8 shows MissingOut.
                 Select Case iCallStatusID
                     Case 1
-                        iCell.Value = New Icon(My.Resources.ico_Log_CalledIn, 16, 16)
+                        iCell.Value = _icoCalledIn
                     Case 3
-                        iCell.Value = New Icon(My.Resources.ico_Log_CalledIn, 16, 16)
+                        iCell.Value = _icoCalledIn
                     Case 4
-                        iCell.Value = New Icon(My.Resources.ico_Log_CalledIn, 16, 16)
+                        iCell.Value = _icoCalledIn
                     Case 5
-                        iCell.Value = New Icon(My.Resources.ico_Log_CalledOut, 16, 16)
+                        iCell.Value = _icoCalledOut
                     Case 6
-                        iCell.Value = New Icon(My.Resources.ico_Log_CalledOut, 16, 16)
+                        iCell.Value = _icoCalledOut
                     Case 7
-                        iCell.Value = New Icon(My.Resources.ico_Log_CalledOut, 16, 16)
+                        iCell.Value = _icoCalledOut
                     Case 2
-                        iCell.Value = New Icon(My.Resources.ico_Log_MissingIn, 16, 16)
+                        iCell.Value = _icoMissingIn
                     Case 8
-                        iCell.Value = New Icon(My.Resources.ico_Log_MissingOut, 16, 16)
+                        iCell.Value = _icoMissingOut
                 End Select
             Catch ex As Exception
 
@@ -277,6 +281,9 @@ Public Class FormCallLog
             End Try
             ' If the worker is already running, no second run is started for this request.
             If Not bgwExport.IsBusy Then
+                _BackgroundWorkerInProgress = True
+                cbFilterIncomming.Enabled = False
+                cbFilterOutgoing.Enabled = False
                 bgwExport.RunWorkerAsync()
             End If
         End If
@@ -292,6 +299,9 @@ Public Class FormCallLog
                 Exit Sub
             End Try
             If Not bgwExport.IsBusy Then
+                _BackgroundWorkerInProgress = True
+                cbFilterIncomming.Enabled = False
+                cbFilterOutgoing.Enabled = False
                 bgwExport.RunWorkerAsync()
             End If
         End If
@@ -349,10 +359,11 @@ Public Class FormCallLog
     ''' <summary>
     ''' Both ReportProgress calls rely on WorkerReportsProgress being set in the designer. A zero
     ''' percent report goes out first so the label changes before any rows are built. With no rows
-    ''' to export, progress jumps straight to 100 and _exportResult keeps whatever it held before.
+    ''' to export, progress jumps straight to 100 and _exportResult is left empty.
     ''' </summary>
     Private Sub bgwExport_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwExport.DoWork
         bgwExport.ReportProgress(0)
+        _exportResult = String.Empty
         Dim iTotalRecordsToExport As Integer
         Dim iCurrentRecord As Integer = 0
         Select Case BgwExportSelection
@@ -429,7 +440,12 @@ Public Class FormCallLog
     ''' on the clipboard after the application exits. Nothing is copied while the result is empty.
     ''' </summary>
     Private Sub bgwExport_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwExport.RunWorkerCompleted
-        If Not String.IsNullOrEmpty(_exportResult) Then
+        _BackgroundWorkerInProgress = False
+        cbFilterIncomming.Enabled = True
+        cbFilterOutgoing.Enabled = True
+        If e.Error IsNot Nothing Then
+            lblSelectedCall.Text = "Export failed: " & e.Error.Message
+        ElseIf Not String.IsNullOrEmpty(_exportResult) Then
             Clipboard.Clear()
             Clipboard.SetDataObject(_exportResult, True)
         End If
