@@ -91,6 +91,9 @@ Public Class FormConfiguration
 
     Private Sub UnloadPanels()
         ' Clear components
+        For i As Integer = Me.pnlSettings.Controls.Count - 1 To 0 Step -1
+            Me.pnlSettings.Controls(i).Dispose()
+        Next
         Me.pnlSettings.Controls.Clear()
         Me.settingsMenu.Nodes.Clear()
 
@@ -167,8 +170,8 @@ Public Class FormConfiguration
     End Sub
 
     Private Sub SettingsChanged(ByVal sender As Object, ByVal e As Events.SettingsChangedEventArgs)
-        ' The button state follows only the most recent event, whichever panel raised it.
-        Me.btnSaveClose.Enabled = e.Changed
+        ' Once any panel reports a change, the button stays enabled.
+        Me.btnSaveClose.Enabled = Me.btnSaveClose.Enabled OrElse e.Changed
         ' The shield is added only for non-administrators. Nothing here removes it again.
         If Not UACSecurity.IsAdmin AndAlso e.UACNeeded Then
             UACSecurity.AddShieldToButton(Me.btnSaveClose)
@@ -180,7 +183,7 @@ Public Class FormConfiguration
     End Sub
 
     Private Sub HotkeyEditing_Event(ByVal sender As Object, ByVal args As Boolean)
-        RaiseEvent HotkeyEditing(1, args)
+        RaiseEvent HotkeyEditing(Me, args)
     End Sub
 #End Region
 
@@ -217,12 +220,12 @@ Public Class FormConfiguration
     End Function
 
     Private Sub AccountDeleted(ByVal sender As Object, ByVal e As Events.AccountDeletedEventArgs)
+        SettingsAccountWrapper.SaveAccount(e.ForAccount, True)
+
         For Each c As ISettings In pnlSettings.Controls
             Dim acc As cfsAccount = TryCast(c, cfsAccount)
 
-            SettingsAccountWrapper.SaveAccount(e.ForAccount, True)
-
-            If acc IsNot Nothing Then
+            If acc IsNot Nothing AndAlso acc.SettingsAccount Is e.ForAccount Then
                 pnlSettings.Controls.Remove(acc)
 
                 ' try to add an account if there's no default callout account
@@ -234,6 +237,7 @@ Public Class FormConfiguration
                 Else
                     AccountAddExisting(calloutAccount)
                 End If
+                Exit For
             End If
         Next
     End Sub
@@ -268,10 +272,10 @@ Public Class FormConfiguration
     End Function
 
     Private Sub AccountAddNew()
-        ' Panels added here get no WarningDuringSave handler, so their save warnings are not
-        ' passed on by this form.
+        ' Panels added here pass their save warnings on through this form.
         Dim newAccount As New cfsAccount(New SettingsAccount(GetNewAccountID, True))
         AddHandler CType(newAccount, ISettings).SettingsChanged, AddressOf SettingsChanged
+        AddHandler CType(newAccount, ISettings).WarningDuringSave, AddressOf ErrorWhileSavingDetected
         AddHandler newAccount.AccountUsed, AddressOf AccountAddNew
         AddHandler newAccount.AccountDisplayChanged, AddressOf AccountDisplayChanged
         AddHandler newAccount.AccountDeleted, AddressOf AccountDeleted
@@ -282,6 +286,7 @@ Public Class FormConfiguration
     Private Sub AccountAddExisting(ByVal loadAccount As SettingsAccount)
         Dim newAccount As New cfsAccount(loadAccount)
         AddHandler CType(newAccount, ISettings).SettingsChanged, AddressOf SettingsChanged
+        AddHandler CType(newAccount, ISettings).WarningDuringSave, AddressOf ErrorWhileSavingDetected
         AddHandler newAccount.AccountUsed, AddressOf AccountAddNew
         AddHandler newAccount.AccountDisplayChanged, AddressOf AccountDisplayChanged
         AddHandler newAccount.AccountDeleted, AddressOf AccountDeleted
@@ -330,6 +335,7 @@ Public Class FormConfiguration
             configFile = New System.IO.FileInfo(configFileUser)
         End If
 
+        configFile.Directory.Create()
         Process.Start(configFile.Directory.FullName)
     End Sub
 
