@@ -107,7 +107,7 @@ Public Class FormDebugConsole
             Try
                 resultValue += key & " = " & CStr(data.Item(key)) & vbCrLf
             Catch ex As Exception
-                resultValue += "ERROR IN ROW"
+                resultValue += "ERROR IN ROW" & vbCrLf
             End Try
         Next
         Return resultValue
