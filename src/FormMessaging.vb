@@ -121,6 +121,9 @@ Public Class FormMessaging
 
         Else
             pnlInfoMessages.Controls.Remove(message)
+            RemoveHandler message.Timeout, AddressOf BalloonTimeout
+            RemoveHandler message.MessageClicked, AddressOf BalloonClick
+            message.Dispose()
             SetSize()
         End If
     End Sub
