@@ -53,6 +53,7 @@ Public Class FrmFlashPanel
             HookItUp(c)
         Next
 
+        RemoveHandler MouseLeave, AddressOf CheckMouseLeave
         AddHandler MouseLeave, AddressOf CheckMouseLeave
     End Sub
 
@@ -61,6 +62,7 @@ Public Class FrmFlashPanel
     ''' </summary>
     ''' <param name="c">Current control</param>
     Public Sub HookItUp(ByVal c As Control)
+        RemoveHandler c.MouseLeave, AddressOf CheckMouseLeave
         AddHandler c.MouseLeave, AddressOf CheckMouseLeave
         If c.HasChildren Then
             For Each c2 As Control In c.Controls
@@ -142,6 +144,9 @@ Public Class FrmFlashPanel
         ListView1.BeginUpdate()
 
         ' Clear all items
+        While ListView1.Controls.Count > 0
+            ListView1.Controls(0).Dispose()
+        End While
         ListView1.Controls.Clear()
 
         ' Load all Accounts
