@@ -27,7 +27,7 @@ Public Class History
     End Function
 
     Public Function getStringArray() As String()
-        Dim ReturnValue(HistoryCollection.Count) As String
+        Dim ReturnValue(HistoryCollection.Count - 1) As String
         Dim i As Integer = 0
         ' The index advances for every element, so each slot lines up with its position in the
         ' collection even if an element is skipped.
