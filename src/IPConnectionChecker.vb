@@ -70,8 +70,8 @@ Public Class IPConnectionChecker
             Dim ips() As System.Net.IPAddress = host.AddressList
 
             Try
-                ' IPv4 only, and only the first resolved address is tried.
-                s = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
+                ' Only the first resolved address is tried, using its address family.
+                s = New Socket(ips(0).AddressFamily, SocketType.Stream, ProtocolType.Tcp)
                 Dim localEndPoint As New IPEndPoint(ips(0), m_port)
 
                 s.Connect(localEndPoint)
@@ -92,8 +92,8 @@ Public Class IPConnectionChecker
         End Function
 
         Private Sub Disconnect()
-            'close socket if it's connected
-            If s.Connected Then
+            'close socket if it was created
+            If s IsNot Nothing Then
                 s.Close()
             End If
         End Sub
