@@ -59,7 +59,7 @@ Namespace My
                     bLoggingAvailable = False
                     ' If logging fails, the crash and the logging error are shown to the user
                     ' instead.
-                    MsgBox("Unhandled problem detected. Caused by errror: " & vbCrLf & e.ToString() & vbCrLf & "Followed by: " & vbCrLf & ex.ToString(), MsgBoxStyle.Exclamation, My.Application.Info.ProductName & " Problem")
+                    MsgBox("Unhandled problem detected. Caused by errror: " & vbCrLf & e.Exception.ToString() & vbCrLf & "Followed by: " & vbCrLf & ex.ToString(), MsgBoxStyle.Exclamation, My.Application.Info.ProductName & " Problem")
                 End Try
 
                 'Try to bring the application back into a working state
@@ -84,7 +84,7 @@ Namespace My
                             ' The shutdown failure is only logged when the event log worked for
                             ' the first entry.
                             If bLoggingAvailable Then
-                                My.LogManager.WriteEntry("Function MyApplication_UnhandledException() could not gently shutdown the application", e.Exception.ToString(), EventLogEntryType.Error)
+                                My.LogManager.WriteEntry("Function MyApplication_UnhandledException() could not gently shutdown the application", e.Exception.ToString() & vbCrLf & "Followed by: " & vbCrLf & ex.ToString(), EventLogEntryType.Error)
                             End If
                         End Try
                         e.ExitApplication = True
