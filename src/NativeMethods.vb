@@ -50,7 +50,7 @@ Friend NotInheritable Class NativeMethods
     ''' The ANSI entry point is paired with CharSet.Ansi, so strings are marshalled as ANSI.
     ''' </summary>
     <DllImport("Kernel32.dll", EntryPoint:="WritePrivateProfileStringA", CharSet:=CharSet.Ansi)> _
-    Friend Shared Function WritePrivateProfileStringA(ByVal section As String, ByVal key As String, ByVal val As String, ByVal fileName As String) As Long
+    Friend Shared Function WritePrivateProfileStringA(ByVal section As String, ByVal key As String, ByVal val As String, ByVal fileName As String) As Integer
     End Function
 
     <DllImport("Kernel32.dll", EntryPoint:="GetPrivateProfileStringA", SetLastError:=True)> _
