@@ -96,6 +96,7 @@ Public Class SerializableManagerConnection
     Public Hostname As String
     Public KeepAlive As Boolean
     Public KeepAliveAfterAuthenticationFailure As Boolean
+    <XmlIgnore()> _
     Public Password As String
     Public PingInterval As Integer
     Public Port As Integer
