@@ -58,6 +58,7 @@ Public Class SettingsAccountWrapper
         If My.Settings.Accounts IsNot Nothing Then
             For Each acc As String In My.Settings.Accounts
                 Dim newAcc As SettingsAccount = SettingsAccount.DeSerializeString(acc)
+                If newAcc Is Nothing Then Continue For
                 ' Marks each account as loaded from settings rather than newly created.
                 newAcc.IsNew = False
                 accs.Add(newAcc)
@@ -74,7 +75,7 @@ Public Class SettingsAccountWrapper
             For i As Integer = 0 To My.Settings.Accounts.Count - 1
                 Dim currentSet As SettingsAccount = SettingsAccount.DeSerializeString(My.Settings.Accounts.Item(i))
                 ' Accounts are matched by ID only, and only the first stored match is removed.
-                If currentSet.ID = account.ID Then
+                If currentSet IsNot Nothing AndAlso currentSet.ID = account.ID Then
                     My.Settings.Accounts.RemoveAt(i)
                     Exit For
                 End If
@@ -87,7 +88,7 @@ Public Class SettingsAccountWrapper
                 Dim currentSet As SettingsAccount = SettingsAccount.DeSerializeString(My.Settings.Accounts.Item(i))
                 ' A stored account with the same ID is replaced where it stands; otherwise the
                 ' account is appended at the end.
-                If currentSet.ID = account.ID Then
+                If currentSet IsNot Nothing AndAlso currentSet.ID = account.ID Then
                     My.Settings.Accounts.Item(i) = account.Serialize
                     changed = True
                     Exit For
@@ -109,7 +110,7 @@ Public Class SettingsAccountWrapper
         For Each acc As SettingsAccount In GetAccounts()
             ' The port must match exactly, the server name ignoring case, and the first match in
             ' stored order wins.
-            If acc.Port = port AndAlso acc.Server.Equals(hostname, StringComparison.OrdinalIgnoreCase) Then
+            If acc.Port = port AndAlso acc.Server IsNot Nothing AndAlso acc.Server.Equals(hostname, StringComparison.OrdinalIgnoreCase) Then
                 Return acc
             End If
         Next
