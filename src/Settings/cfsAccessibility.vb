@@ -24,7 +24,7 @@ Public Class cfsAccessibility
         Get
             ' Reading Handle creates the window handle if it does not exist yet. The key is unique
             ' only while this control is alive.
-            Return Me.Handle
+            Return Me.Handle.ToString()
         End Get
     End Property
 
@@ -279,13 +279,13 @@ Public Class cfsAccessibility
     End Function
 
     ''' <summary>
-    ''' _changeRequiresUAC reflects only the most recent change. A later SetChanged() without an
-    ''' argument clears an earlier True.
+    ''' _changeRequiresUAC stays True once any change since the last load or save needed
+    ''' elevation. A later SetChanged() without an argument keeps an earlier True.
     ''' </summary>
     Private Sub SetChanged(Optional ByVal andNeedUAC As Boolean = False)
         If _enableChangeDetection = True Then
             _changed = True
-            _changeRequiresUAC = andNeedUAC
+            _changeRequiresUAC = _changeRequiresUAC OrElse andNeedUAC
             RaiseEvent SettingsChanged(Me, New Events.SettingsChangedEventArgs(_changed, _changeRequiresUAC))
         End If
     End Sub
