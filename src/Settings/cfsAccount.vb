@@ -308,10 +308,13 @@ Public Class cfsAccount
                 GetCleaningRows(counter) = New SettingsNumberCleaningRegex
                 GetCleaningRows(counter).Search = CStr(row.Cells(0).Value)
                 GetCleaningRows(counter).Replace = CStr(row.Cells(1).Value)
-                ' A missing or non-Boolean RegEx value is saved as False.
+                ' A missing RegEx value, or one that is neither Boolean nor "True" as text, is saved
+                ' as False.
                 If row.Cells(2).Value IsNot Nothing Then
                     If TypeOf row.Cells(2).Value Is Boolean Then
                         GetCleaningRows(counter).IsRegex = CBool(row.Cells(2).Value)
+                    ElseIf TypeOf row.Cells(2).Value Is String Then
+                        GetCleaningRows(counter).IsRegex = String.Equals(CStr(row.Cells(2).Value), Boolean.TrueString, StringComparison.OrdinalIgnoreCase)
                     Else
                         GetCleaningRows(counter).IsRegex = False
                     End If
@@ -998,6 +1001,8 @@ Public Class cfsAccount
             ' The code replaces the remembered selection and is then left selected. With "abcdef",
             ' a stored range of 2 to 4 and code "XY", the text becomes "abXYef" with start 2 and
             ' length 2.
+            _lastSelectedTextBoxCharLocEnd = Math.Min(_lastSelectedTextBoxCharLocEnd, _lastSelectedTextBoxObject.TextLength)
+            _lastSelectedTextBoxCharLocStart = Math.Min(_lastSelectedTextBoxCharLocStart, _lastSelectedTextBoxCharLocEnd)
             UpdateTextboxWithReplaceCode(_lastSelectedTextBoxObject, _lastSelectedTextBoxCharLocStart, _lastSelectedTextBoxCharLocEnd, replacerCode)
             _lastSelectedTextBoxObject.Focus()
             _lastSelectedTextBoxObject.SelectionStart = _lastSelectedTextBoxCharLocStart
