@@ -41,7 +41,7 @@ Public Class cfsExperimental
     Public ReadOnly Property Key() As String Implements ISettings.Key
         Get
             ' Reading Handle creates the window handle if it does not exist yet.
-            Return Me.Handle
+            Return Me.Handle.ToString()
         End Get
     End Property
 
