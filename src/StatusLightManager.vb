@@ -73,6 +73,7 @@ Public Class StatusLightManager
   ''' <param name="overideColor"></param>
   ''' <remarks></remarks>
   Public Sub PeekStatus(state As Enums.ApplicationStatus, overideColor As Color, overideVolume As Integer)
+    If _busyLightSdk Is Nothing Then Exit Sub
     ShowStatusInternal(state, overideColor, overideVolume)
     ' Blocks the calling thread for one second so the peeked status stays visible before the
     ' cached one returns.
@@ -92,7 +93,7 @@ Public Class StatusLightManager
     ' replayed later by Busylight_Changed.
     _lastStatus = state
 
-    If My.Settings.BusylightEnabled = False Or _lastConnectedAmount <= 0 Then Exit Sub
+    If My.Settings.BusylightEnabled = False Or _lastConnectedAmount <= 0 Or _busyLightSdk Is Nothing Then Exit Sub
 
     ShowStatusInternal(state)
   End Sub
@@ -167,11 +168,11 @@ Public Class StatusLightManager
     ' Raised by the SDK when devices change; the count decides whether ShowStatus sends anything.
     Dim connectedAmount As Integer = _busyLightSdk.GetAttachedBusylightDeviceList.Count
 
+    _lastConnectedAmount = connectedAmount
+
     If connectedAmount > 0 Then
       Me.ShowStatus(_lastStatus)
     End If
-
-    _lastConnectedAmount = connectedAmount
   End Sub
 
   ''' <summary>
@@ -191,6 +192,9 @@ Public Class StatusLightManager
     Else
       ' A new SDK instance is created on each enabled Connect, and its handler is attached to that
       ' instance.
+      If _busyLightSdk IsNot Nothing Then
+        RemoveHandler _busyLightSdk.BusyLightChanged, AddressOf Me.Busylight_Changed
+      End If
       _busyLightSdk = New Busylight.SDK
 
       _lastConnectedAmount = _busyLightSdk.GetAttachedBusylightDeviceList.Count
