@@ -49,6 +49,7 @@ Public Class TrayManager
     End Sub
 
     Public Sub unload()
+        m_ringertimer.Dispose()
         Try
             If newNotifier IsNot Nothing Then
                 newNotifier.Dispose()
@@ -71,6 +72,7 @@ Public Class TrayManager
     End Sub
 
     Private Sub m_ringertimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles m_ringertimer.Elapsed
+        If Not m_ringertimer.Enabled OrElse newNotifier Is Nothing Then Exit Sub
         ' Steps through the frames and wraps back to 0, giving 0,1,0,1 with two icons.
         If m_currentringicon < (RingingIcons.Length - 1) Then
             m_currentringicon += 1
