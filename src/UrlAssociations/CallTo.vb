@@ -15,6 +15,18 @@ Public NotInheritable Class CallTo
     Private Sub New()
     End Sub
 
+    Private Shared Function CreateChild(key As RegistryKey, name As String) As RegistryKey
+        Using key
+            Return key.CreateSubKey(name)
+        End Using
+    End Function
+
+    Private Shared Function OpenChild(key As RegistryKey, name As String) As RegistryKey
+        Using key
+            Return key.OpenSubKey(name)
+        End Using
+    End Function
+
     Public Shared Function Install(path As String, Optional forCurrentUser As Boolean = True) As Boolean
         Try
             ' Old DefaultIcon and shell subtrees are cleared first so no earlier command survives.
@@ -31,40 +43,46 @@ Public NotInheritable Class CallTo
                 parent = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(SubKey)
             End If
 
-            Dim child As RegistryKey = parent.CreateSubKey("DefaultIcon", RegistryKeyPermissionCheck.ReadWriteSubTree)
+            Using parent
+                Dim child As RegistryKey = parent.CreateSubKey("DefaultIcon", RegistryKeyPermissionCheck.ReadWriteSubTree)
 
-            If child IsNot Nothing Then
-                ' The icon value is the quoted path with icon index 1, for example "app.exe",1.
-                child.SetValue("", ("""" & path) + """,1")
-            Else
-                Return False
-            End If
+                If child IsNot Nothing Then
+                    ' The icon value is the quoted path with icon index 1, for example "app.exe",1.
+                    Using child
+                        child.SetValue("", ("""" & path) + """,1")
+                    End Using
+                Else
+                    Return False
+                End If
 
-            child = parent.CreateSubKey("shell", RegistryKeyPermissionCheck.ReadWriteSubTree)
-
-            If child IsNot Nothing Then
-
-                child = child.CreateSubKey("open")
+                child = parent.CreateSubKey("shell", RegistryKeyPermissionCheck.ReadWriteSubTree)
 
                 If child IsNot Nothing Then
 
-                    child = child.CreateSubKey("command")
+                    child = CreateChild(child, "open")
 
                     If child IsNot Nothing Then
 
-                        ' %1 receives the full link, for example "app.exe" "callto:123". Quoting
-                        ' keeps it as one argument even when it contains spaces.
-                        child.SetValue("", ("""" & path) + """ ""%1""")
+                        child = CreateChild(child, "command")
 
+                        If child IsNot Nothing Then
+
+                            ' %1 receives the full link, for example "app.exe" "callto:123". Quoting
+                            ' keeps it as one argument even when it contains spaces.
+                            Using child
+                                child.SetValue("", ("""" & path) + """ ""%1""")
+                            End Using
+
+                        Else
+                            Return False
+                        End If
                     Else
                         Return False
                     End If
                 Else
                     Return False
                 End If
-            Else
-                Return False
-            End If
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString())
             Return False
@@ -85,7 +103,10 @@ Public NotInheritable Class CallTo
             subKey1 = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(SubKey)
         End If
 
-        Return subKey1 IsNot Nothing AndAlso subKey1.OpenSubKey("shell") IsNot Nothing
+        If subKey1 Is Nothing Then Return False
+        Using shell As RegistryKey = OpenChild(subKey1, "shell")
+            Return shell IsNot Nothing
+        End Using
     End Function
 
     ''' <summary>
@@ -107,27 +128,29 @@ Public NotInheritable Class CallTo
             Return RegistryState.NoAccess
         End If
 
-        Dim child As RegistryKey = parent.OpenSubKey("DefaultIcon")
+        Dim child As RegistryKey = OpenChild(parent, "DefaultIcon")
 
         If child Is Nothing Then
             Return RegistryState.NoAccess
         End If
 
-        Dim icon As String
+        Using child
+            Dim icon As String
 
-        Try
-            icon = CStr(child.GetValue("", ""))
-        Catch ex As Exception
-            icon = ""
-        End Try
+            Try
+                icon = CStr(child.GetValue("", ""))
+            Catch ex As Exception
+                icon = ""
+            End Try
 
-        If icon.Equals(String.Empty) Then
-            Return RegistryState.NoAccess
-        ElseIf icon.ToUpper().Contains(GetType(RegistryEdit).Assembly.Location.ToUpper()) Then
-            Return RegistryState.Ours
-        Else
-            Return RegistryState.Others
-        End If
+            If icon.Equals(String.Empty) Then
+                Return RegistryState.NoAccess
+            ElseIf icon.ToUpper().Contains(GetType(RegistryEdit).Assembly.Location.ToUpper()) Then
+                Return RegistryState.Ours
+            Else
+                Return RegistryState.Others
+            End If
+        End Using
     End Function
 
     ''' <summary>
@@ -148,9 +171,11 @@ Public NotInheritable Class CallTo
                     subKey1 = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(SubKey, True)
                 End If
 
-                subKey1.DeleteSubKeyTree("DefaultIcon")
+                Using subKey1
+                    subKey1.DeleteSubKeyTree("DefaultIcon")
 
-                subKey1.DeleteSubKeyTree("shell")
+                    subKey1.DeleteSubKeyTree("shell")
+                End Using
             End If
         Catch ex As Exception
             Return False
@@ -178,57 +203,61 @@ Public NotInheritable Class CallTo
             Return False
         End If
 
-        Dim shell As RegistryKey
+        Using subKey1
+            Dim shell As RegistryKey
 
-        Try
-            callToDescription = CStr(subKey1.GetValue("", ""))
-        Catch ex As Exception
-            callToDescription = ""
-        End Try
+            Try
+                callToDescription = CStr(subKey1.GetValue("", ""))
+            Catch ex As Exception
+                callToDescription = ""
+            End Try
 
-        shell = subKey1.OpenSubKey("shell")
-
-        If shell Is Nothing Then
-            callToURL = ""
-        Else
-
-            shell = shell.OpenSubKey("open")
+            shell = subKey1.OpenSubKey("shell")
 
             If shell Is Nothing Then
                 callToURL = ""
             Else
 
-                shell = shell.OpenSubKey("command")
+                shell = OpenChild(shell, "open")
 
                 If shell Is Nothing Then
                     callToURL = ""
                 Else
-                    Try
-                        callToURL = CStr(shell.GetValue("", ""))
-                    Catch ex As Exception
-                        callToURL = ""
-                    End Try
 
+                    shell = OpenChild(shell, "command")
+
+                    If shell Is Nothing Then
+                        callToURL = ""
+                    Else
+                        Try
+                            callToURL = CStr(shell.GetValue("", ""))
+                        Catch ex As Exception
+                            callToURL = ""
+                        End Try
+                        shell.Close()
+
+                    End If
                 End If
             End If
-        End If
 
-        Dim ico As RegistryKey = subKey1.OpenSubKey("DefaultIcon")
+            Dim ico As RegistryKey = subKey1.OpenSubKey("DefaultIcon")
 
-        If ico Is Nothing Then
-            callToIcon = ""
-        Else
-
-            Try
-                callToIcon = CStr(ico.GetValue("", ""))
-            Catch ex As Exception
+            If ico Is Nothing Then
                 callToIcon = ""
-            End Try
-        End If
-        If (Not String.IsNullOrEmpty(callToDescription) OrElse Not String.IsNullOrEmpty(callToURL) OrElse Not String.IsNullOrEmpty(callToIcon)) Then
-            Return True
-        End If
-        Return False
+            Else
+
+                Try
+                    callToIcon = CStr(ico.GetValue("", ""))
+                Catch ex As Exception
+                    callToIcon = ""
+                End Try
+                ico.Close()
+            End If
+            If (Not String.IsNullOrEmpty(callToDescription) OrElse Not String.IsNullOrEmpty(callToURL) OrElse Not String.IsNullOrEmpty(callToIcon)) Then
+                Return True
+            End If
+            Return False
+        End Using
     End Function
 End Class
 End Namespace
