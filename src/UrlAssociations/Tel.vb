@@ -15,13 +15,29 @@ Public NotInheritable Class Tel
     Private Sub New()
     End Sub
 
+    Private Shared Function CreateChild(key As RegistryKey, name As String) As RegistryKey
+        Try
+            Return key.CreateSubKey(name)
+        Finally
+            key.Close()
+        End Try
+    End Function
+
+    Private Shared Function OpenChild(key As RegistryKey, name As String) As RegistryKey
+        Try
+            Return key.OpenSubKey(name)
+        Finally
+            key.Close()
+        End Try
+    End Function
+
     Public Shared Function Install(path As String, Optional forCurrentUser As Boolean = True) As Boolean
+        Dim parent As RegistryKey = Nothing
+        Dim child As RegistryKey = Nothing
         Try
             ' Clears any earlier DefaultIcon and shell subtrees first. The result is ignored, so
             ' Install continues even if clearing failed.
             Remove(forCurrentUser)
-
-            Dim parent As RegistryKey
 
             If forCurrentUser Then
                 parent = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(SubKey)
@@ -31,11 +47,12 @@ Public NotInheritable Class Tel
                 parent = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(SubKey)
             End If
 
-            Dim child As RegistryKey = parent.CreateSubKey("DefaultIcon", RegistryKeyPermissionCheck.ReadWriteSubTree)
+            child = parent.CreateSubKey("DefaultIcon", RegistryKeyPermissionCheck.ReadWriteSubTree)
 
             If child IsNot Nothing Then
                 ' The value is the quoted path plus icon index 1, for example "app.exe",1.
                 child.SetValue("", ("""" & path) + """,1")
+                child.Close()
             Else
                 Return False
             End If
@@ -44,11 +61,11 @@ Public NotInheritable Class Tel
 
             If child IsNot Nothing Then
 
-                child = child.CreateSubKey("open")
+                child = CreateChild(child, "open")
 
                 If child IsNot Nothing Then
 
-                    child = child.CreateSubKey("command")
+                    child = CreateChild(child, "command")
 
                     If child IsNot Nothing Then
 
@@ -68,6 +85,13 @@ Public NotInheritable Class Tel
         Catch ex As Exception
             MessageBox.Show(ex.Message.ToString())
             Return False
+        Finally
+            If child IsNot Nothing Then
+                child.Close()
+            End If
+            If parent IsNot Nothing Then
+                parent.Close()
+            End If
         End Try
 
         Return True
@@ -85,7 +109,15 @@ Public NotInheritable Class Tel
             subKey1 = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(SubKey)
         End If
 
-        Return subKey1 IsNot Nothing AndAlso subKey1.OpenSubKey("shell") IsNot Nothing
+        If subKey1 Is Nothing Then
+            Return False
+        End If
+
+        Using subKey1
+            Using shellKey As RegistryKey = subKey1.OpenSubKey("shell")
+                Return shellKey IsNot Nothing
+            End Using
+        End Using
     End Function
 
     ''' <summary>
@@ -108,7 +140,7 @@ Public NotInheritable Class Tel
             Return RegistryState.NoAccess
         End If
 
-        Dim child As RegistryKey = parent.OpenSubKey("DefaultIcon")
+        Dim child As RegistryKey = OpenChild(parent, "DefaultIcon")
 
         If child Is Nothing Then
             Return RegistryState.NoAccess
@@ -122,6 +154,7 @@ Public NotInheritable Class Tel
         Catch ex As Exception
             icon = ""
         End Try
+        child.Close()
 
         If icon.Equals(String.Empty) Then
             Return RegistryState.NoAccess
@@ -150,9 +183,11 @@ Public NotInheritable Class Tel
                     subKey1 = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(SubKey, True)
                 End If
 
-                subKey1.DeleteSubKeyTree("DefaultIcon")
+                Using subKey1
+                    subKey1.DeleteSubKeyTree("DefaultIcon")
 
-                subKey1.DeleteSubKeyTree("shell")
+                    subKey1.DeleteSubKeyTree("shell")
+                End Using
             End If
         Catch ex As Exception
             Return False
@@ -196,13 +231,13 @@ Public NotInheritable Class Tel
             callToURL = ""
         Else
 
-            shell = shell.OpenSubKey("open")
+            shell = OpenChild(shell, "open")
 
             If shell Is Nothing Then
                 callToURL = ""
             Else
 
-                shell = shell.OpenSubKey("command")
+                shell = OpenChild(shell, "command")
 
                 If shell Is Nothing Then
                     callToURL = ""
@@ -230,6 +265,13 @@ Public NotInheritable Class Tel
             End Try
 
         End If
+        If shell IsNot Nothing Then
+            shell.Close()
+        End If
+        If ico IsNot Nothing Then
+            ico.Close()
+        End If
+        subKey1.Close()
         If (Not String.IsNullOrEmpty(callToDescription) OrElse Not String.IsNullOrEmpty(callToURL) OrElse Not String.IsNullOrEmpty(callToIcon)) Then
             Return True
         End If
