@@ -118,20 +118,23 @@ Public Class ScreenHelper
     Private Sub GetVirtualScreenInfo()
 
         Dim rcScreen As Rectangle
+        rcVirtualScreen = Rectangle.Empty
         For Each screenItem As Screen In Screen.AllScreens
             rcScreen = screenItem.WorkingArea
 
             If rcScreen.Left < rcVirtualScreen.Left Then
+                rcVirtualScreen.Width = rcVirtualScreen.Right - rcScreen.Left
                 rcVirtualScreen.X = rcScreen.Left
             End If
             If rcScreen.Right > rcVirtualScreen.Right Then
-                rcVirtualScreen.Width = rcScreen.Right
+                rcVirtualScreen.Width = rcScreen.Right - rcVirtualScreen.Left
             End If
             If rcScreen.Top < rcVirtualScreen.Top Then
+                rcVirtualScreen.Height = rcVirtualScreen.Bottom - rcScreen.Top
                 rcVirtualScreen.Y = rcScreen.Top
             End If
             If rcScreen.Bottom > rcVirtualScreen.Bottom Then
-                rcVirtualScreen.Height = rcScreen.Bottom
+                rcVirtualScreen.Height = rcScreen.Bottom - rcVirtualScreen.Top
             End If
         Next
 
