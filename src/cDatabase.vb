@@ -212,9 +212,9 @@ Public Class cDatabase
     Public Function getFirstFieldAsBoolean(ByVal sQuery As String, Optional ByVal ShowErrors As Boolean = True, Optional ByVal ResultOnError As Boolean = False) As Boolean
         Dim ds As DataSet = New DataSet
         If ShowErrors Then
-            ' Both branches yield Nothing on an SQLite error. The overload below turns that into
-            ' ResultOnError.
-            ds = executeQuery(sQuery)
+            ' An SQLite error is thrown here. The Else branch yields Nothing, which the overload
+            ' below turns into ResultOnError.
+            ds = executeQuery(sQuery, True)
         Else
             Dim iErrorCode As Integer
             Dim sErrorMessage As String = ""
@@ -242,7 +242,7 @@ Public Class cDatabase
     Public Function getFirstFieldAsLong(ByVal sQuery As String, Optional ByVal ShowErrors As Boolean = True) As Long
         Dim oRD As DataSet = New DataSet
         If ShowErrors Then
-            oRD = executeQuery(sQuery)
+            oRD = executeQuery(sQuery, True)
         Else
             Dim iErrorCode As Integer
             Dim sErrorMessage As String = ""
@@ -268,7 +268,7 @@ Public Class cDatabase
     Public Function getFirstFieldAsDouble(ByVal sQuery As String, Optional ByVal ShowErrors As Boolean = True, Optional ByVal FallBackValue As Double = -1) As Double
         Dim oRD As DataSet = New DataSet
         If ShowErrors Then
-            oRD = executeQuery(sQuery)
+            oRD = executeQuery(sQuery, True)
         Else
             Dim iErrorCode As Integer
             Dim sErrorMessage As String = ""
@@ -533,7 +533,7 @@ Public Class cDatabase
     Public Function getFFStr(sQuery As String, Optional ValueOnNoRow As String = "") As String
         ' ValueOnNoRow covers only an empty result. A NULL in the first cell makes the conversion
         ' throw.
-        Dim ds As DataSet = executeQuery(sQuery)
+        Dim ds As DataSet = executeQuery(sQuery, True)
         If ds.Tables(0).Rows.Count = 0 Then
             'No row is OK
             Return ValueOnNoRow
@@ -561,7 +561,7 @@ Public Class cDatabase
         Return CLng(ds.Tables(0).Rows(0)(0))
     End Function
     Public Function getFFDec(sQuery As String, Optional ValueOnNoRow As Decimal = -1) As Decimal
-        Dim ds As DataSet = executeQuery(sQuery)
+        Dim ds As DataSet = executeQuery(sQuery, True)
         If ds.Tables(0).Rows.Count = 0 Then
             'No row is OK
             Return ValueOnNoRow
@@ -569,7 +569,7 @@ Public Class cDatabase
         Return CDec(ds.Tables(0).Rows(0)(0))
     End Function
     Public Function getFFDbl(sQuery As String, Optional ValueOnNoRow As Double = -1) As Double
-        Dim ds As DataSet = executeQuery(sQuery)
+        Dim ds As DataSet = executeQuery(sQuery, True)
         If ds.Tables(0).Rows.Count = 0 Then
             'No row is OK
             Return ValueOnNoRow
@@ -577,7 +577,7 @@ Public Class cDatabase
         Return CDbl(ds.Tables(0).Rows(0)(0))
     End Function
     Public Function getFFBool(sQuery As String, Optional ValueOnNoRow As Boolean = False) As Boolean
-        Dim ds As DataSet = executeQuery(sQuery)
+        Dim ds As DataSet = executeQuery(sQuery, True)
         If ds.Tables(0).Rows.Count = 0 Then
             'No row is OK
             Return ValueOnNoRow
@@ -585,7 +585,7 @@ Public Class cDatabase
         Return CBool(ds.Tables(0).Rows(0)(0))
     End Function
     Public Function getFirstRow(sQuery As String, Optional ValueOnNoRow As DataRow = Nothing) As DataRow
-        Dim ds As DataSet = executeQuery(sQuery)
+        Dim ds As DataSet = executeQuery(sQuery, True)
         If ds.Tables(0).Rows.Count = 0 Then
             'No row is OK
             Return ValueOnNoRow
