@@ -166,6 +166,9 @@ Public Class cfsAccessibility
                 Case CheckState.Unchecked
                     BRes = RegisterAutorun(False)
             End Select
+            If Not BRes Then
+                RaiseEvent WarningDuringSave(Me, New WarningDuringSaveEventArgs(True, "Autostart setting cannot be set.", Nothing))
+            End If
             ' IE and callto failures are caught separately, so one failing does not stop the other
             ' and each becomes a WarningDuringSave. RegisterAutorun is outside any Try, so an
             ' exception there ends the save before these steps and before the flag reset.
@@ -331,13 +334,13 @@ Public Class cfsAccessibility
 
 #Region "Event handlers (adapted from OutputsettingsDialog"
     ''' <summary>
-    ''' Ignored while loading. Each call replaces the UAC flag with AndNeedUAC rather than combining
-    ''' it with the earlier value.
+    ''' Ignored while loading. Each call combines AndNeedUAC with the earlier UAC flag, so a pending
+    ''' need for UAC stays until the flags are reset.
     ''' </summary>
     Private Sub setChanged(Optional ByVal AndNeedUAC As Boolean = False)
         If Me.m_enablechangedetection Then
             m_changed = True
-            m_changeRequiresUAC = AndNeedUAC
+            m_changeRequiresUAC = m_changeRequiresUAC OrElse AndNeedUAC
             RaiseEvent SettingsChanged(Me, New SettingsChangedEventArgs(m_changed, m_changeRequiresUAC))
         End If
     End Sub
