@@ -851,10 +851,12 @@ Public Class cfsAccount
 
             'fill array with current row
             Dim sTmp(4) As String
+            Dim oTmp(4) As Object
             ' The saved copy holds up to five columns; both grids have two or three. Cell values
             ' are stored as their text, and empty cells as empty strings.
             For i = 0 To theDatagrid.Columns.Count - 1
                 Dim nothingValue As Object = theDatagrid.Rows(selrowindex).Cells(i).Value
+                oTmp(i) = nothingValue
                 If nothingValue IsNot Nothing Then
                     sTmp(i) = nothingValue.ToString()
                 Else
@@ -876,11 +878,14 @@ Public Class cfsAccount
                     ' Swaps values cell by cell while the row objects stay in place, then
                     ' selection follows the moved values.
                     theDatagrid.Rows(selrowindex).Cells(i).Value = theDatagrid.Rows(iOtherRow).Cells(i).Value
-                    theDatagrid.Rows(iOtherRow).Cells(i).Value = sTmp(i)
+                    theDatagrid.Rows(iOtherRow).Cells(i).Value = oTmp(i)
                 Next
                 toSelect(iOtherRow, theDatagrid)
             ElseIf range = mode.top Or range = mode.bottom Then
                 reshuffleRows(sTmp, selrowindex, range, theDatagrid)
+                For i = 0 To theDatagrid.Columns.Count - 1
+                    theDatagrid.Rows(If(range = mode.top, 0, theDatagrid.Rows.Count - 2)).Cells(i).Value = oTmp(i)
+                Next
             End If
         End If
     End Sub
@@ -1074,6 +1079,8 @@ Public Class cfsAccount
     End Sub
 
     Private Sub UpdateTextboxWithReplaceCode(ByRef TextboxToChange As Windows.Forms.TextBox, ByVal StartPos As Integer, ByVal EndPos As Integer, ByVal ReplaceCode As String)
+        StartPos = Math.Min(StartPos, TextboxToChange.Text.Length)
+        EndPos = Math.Min(Math.Max(EndPos, StartPos), TextboxToChange.Text.Length)
         TextboxToChange.Text = TextboxToChange.Text.Substring(0, StartPos) & ReplaceCode & LastSelectedTextBoxObject.Text.Substring(EndPos)
     End Sub
 
