@@ -109,6 +109,7 @@ Public Class frmADAT
         ' allowStart must be set to True before the form loads, or the form closes itself.
         If Not Me.allowStart Then
             Me.Close()
+            Exit Sub
         End If
 
         initializeSuggestBox()
@@ -222,6 +223,7 @@ Public Class frmADAT
                 Me.Manager.connect(True)
             End If
         End If
+        bWasConnectedBeforeNetworkLoss = False
     End Sub
     Public Sub ConnectionLostADAT()
         If Me.Manager.isConnected Then
