@@ -80,6 +80,9 @@ Public Class frmConfiguration
 
     Private Sub UnloadPanels()
         'clear menu and controls
+        For i As Integer = pnlSettings.Controls.Count - 1 To 0 Step -1
+            pnlSettings.Controls(i).Dispose()
+        Next
         pnlSettings.Controls.Clear()
         settingsMenu.Nodes.Clear()
 
@@ -178,7 +181,7 @@ Public Class frmConfiguration
 
     Private Sub HotkeyEditing_Event(ByVal sender As Object, ByVal args As Boolean)
         'Propogate hotkey editing events
-        RaiseEvent HotkeyEditing(1, args)
+        RaiseEvent HotkeyEditing(Me, args)
     End Sub
 
     Private Sub frmConfiguration_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
@@ -219,12 +222,13 @@ Public Class frmConfiguration
         'Find account settings windows
         For Each ctlSettingForm As ISettings In pnlSettings.Controls
             ISA = ctlSettingForm
-            If TypeOf ISA Is cfsAccount Then
+            If TypeOf ISA Is cfsAccount AndAlso ISA.Key = AccountKey Then
                 'If account window is found, remove from list and display a new account setting
                 CISA = CType(ISA, cfsAccount)
                 pnlSettings.Controls.Remove(CISA)
-                ' Each removed account panel is replaced by a new blank account panel.
+                ' The removed account panel is replaced by a new blank account panel.
                 AccountAddNew()
+                Exit For
             End If
         Next
     End Sub
@@ -263,6 +267,7 @@ Public Class frmConfiguration
         'Add a new settings menu for an account
         Dim cfsA As New cfsAccount(New SettingsAccount(getNewAccountID, True))
         AddHandler CType(cfsA, ISettings).SettingsChanged, New ISettings.SettingsChangedEventHandler(AddressOf Me.SettingsChanged)
+        AddHandler CType(cfsA, ISettings).WarningDuringSave, New ISettings.WarningDuringSaveEventHandler(AddressOf Me.ErrorWhileSavingDetected)
         AddHandler cfsA.AccountUsed, New cfsAccount.AccountUsedEventHandler(AddressOf Me.AccountAddNew)
         AddHandler cfsA.AccountDisplayChanged, New cfsAccount.AccountDisplayChangedEventHandler(AddressOf Me.AccountDisplayChanged)
         AddHandler cfsA.AccountDeleted, New cfsAccount.AccountDeletedEventHandler(AddressOf Me.AccountDeleted)
@@ -315,6 +320,7 @@ Public Class frmConfiguration
             fiConfigFile = New IO.FileInfo(sPathConfigFile)
         End If
 
+        fiConfigFile.Directory.Create()
         GenericFunctions.openWithShell(fiConfigFile.Directory.FullName)
 
     End Sub
