@@ -128,7 +128,7 @@ Public Class frmDebugConsole
                 ' instead of aborting the whole dump.
                 result = String.Concat(result, CType(row, String), " = ", CType(Data(row), String), ControlChars.NewLine)
             Catch Exception As Exception
-                result += "ERROR IN ROW"
+                result += "ERROR IN ROW" & ControlChars.NewLine
             End Try
 
         Next
