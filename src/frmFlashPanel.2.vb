@@ -38,6 +38,7 @@ Partial Public Class frmFlashPanel
             HookItUp(c)
         Next
 
+        RemoveHandler Me.MouseLeave, AddressOf CheckMouseLeave
         AddHandler Me.MouseLeave, AddressOf CheckMouseLeave
     End Sub
 
@@ -45,6 +46,7 @@ Partial Public Class frmFlashPanel
     ''' Recursive, so the contact rows nested inside ListView1 are reached as well.
     ''' </summary>
     Public Sub HookItUp(ByVal c As Control)
+        RemoveHandler c.MouseLeave, AddressOf CheckMouseLeave
         AddHandler c.MouseLeave, AddressOf CheckMouseLeave
         If c.HasChildren = True Then
             For Each childcontrol As Control In c.Controls
@@ -133,7 +135,12 @@ Partial Public Class frmFlashPanel
     ''' </summary>
     Public Sub LoadData()
         ListView1.BeginUpdate()
+        Dim oldRows(ListView1.Controls.Count - 1) As Control
+        ListView1.Controls.CopyTo(oldRows, 0)
         ListView1.Controls.Clear()
+        For Each oldRow As Control In oldRows
+            oldRow.Dispose()
+        Next
         Dim i As Integer = 0
         Dim contact As FlashPanelContact
         For Each account As SettingsAccount In SettingsAccountWrapper.getAccounts
@@ -376,6 +383,9 @@ Partial Public Class frmFlashPanel
 
     Public Overloads Sub Dispose()
         CloseMe()
+        m_showtimer.Dispose()
+        m_fadeTimer.Dispose()
+        MyBase.Dispose()
     End Sub
 
 End Class
