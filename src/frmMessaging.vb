@@ -118,7 +118,10 @@ Public Class frmMessaging
         Else
             ' Removing the last balloon hides the form through setSize.
             pnlInfoMessages.Controls.Remove(message)
+            RemoveHandler message.Timeout, AddressOf BalloonTimeout
+            RemoveHandler message.MessageClicked, AddressOf BalloonClick
             setSize()
+            message.Dispose()
         End If
     End Sub
     ''' <summary>
