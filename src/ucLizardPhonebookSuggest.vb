@@ -67,6 +67,7 @@ Const SuggestColumnPhonenumber As Integer = 2
 
     Public Sub suggest_up()
         ' up
+        If Me.lvSuggest.Items.Count = 0 Then Exit Sub
         If m_selectedindex = -1 Then m_selectedindex = 0
         If m_selectedindex > 0 Then
             m_selectedindex -= 1
@@ -82,6 +83,7 @@ Const SuggestColumnPhonenumber As Integer = 2
 
     Public Sub suggest_down()
         ' down
+        If Me.lvSuggest.Items.Count = 0 Then Exit Sub
         If m_selectedindex < (Me.lvSuggest.Items.Count - 1) Then m_selectedindex += 1
         Me.lvSuggest.Items.Item(m_selectedindex).Selected = True
         Dim topofview As Integer = getCurrentTopOfViewIndex()
