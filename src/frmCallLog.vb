@@ -3,6 +3,10 @@ Public Class frmCallLog
 
     Private _DataAdapter As dataLogClass = Nothing
     Private ExportResult As String = String.Empty
+    Private ReadOnly _icoCalledIn As Bitmap = New Icon(My.Resources.ico_Log_CalledIn, 16, 16).ToBitmap
+    Private ReadOnly _icoCalledOut As Bitmap = New Icon(My.Resources.ico_Log_CalledOut, 16, 16).ToBitmap
+    Private ReadOnly _icoMissingIn As Bitmap = New Icon(My.Resources.ico_Log_MissingIn, 16, 16).ToBitmap
+    Private ReadOnly _icoMissingOut As Bitmap = New Icon(My.Resources.ico_Log_MissingOut, 16, 16).ToBitmap
 
 #Region "Initialization / Destruction"
 
@@ -198,17 +202,13 @@ Public Class frmCallLog
             ' incoming; any other ID leaves the cell without an icon.
             Select Case CallStatusID
                 Case 2
-                    cell.Value = New Icon( _
-                    my.Resources.ico_Log_MissingIn, 16, 16).ToBitmap
+                    cell.Value = _icoMissingIn
                 Case 8
-                    cell.Value = New Icon( _
-                    my.Resources.ico_Log_MissingOut, 16, 16).ToBitmap
+                    cell.Value = _icoMissingOut
                 Case 5, 6, 7
-                    cell.Value = New Icon( _
-                    my.Resources.ico_Log_CalledOut, 16, 16).ToBitmap
+                    cell.Value = _icoCalledOut
                 Case 1, 3, 4
-                    cell.Value = New Icon( _
-                        my.Resources.ico_Log_CalledIn, 16, 16).ToBitmap
+                    cell.Value = _icoCalledIn
             End Select
         End If
 
@@ -326,9 +326,10 @@ Public Class frmCallLog
                 Return
             End Try
 
-            ' If the worker is still busy the new mission and selection are stored but no new run
-            ' starts.
             If Not bgwExport.IsBusy Then
+                _BackgroundWorkerInProgress = True
+                cbFilterIncomming.Enabled = False
+                cbFilterOutgoing.Enabled = False
                 bgwExport.RunWorkerAsync()
             End If
         End If
@@ -345,6 +346,9 @@ Public Class frmCallLog
                 Return
             End Try
             If Not bgwExport.IsBusy Then
+                _BackgroundWorkerInProgress = True
+                cbFilterIncomming.Enabled = False
+                cbFilterOutgoing.Enabled = False
                 bgwExport.RunWorkerAsync()
             End If
         End If
@@ -428,6 +432,7 @@ Public Class frmCallLog
     Private Sub bgwExport_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwExport.DoWork
         ' Reporting 0 first shows the export label before any row is processed.
         bgwExport.ReportProgress(0)
+        ExportResult = String.Empty
         'Using the selected rows and the selected mode...
 
         Dim iMax As Integer = -1
@@ -440,7 +445,7 @@ Public Class frmCallLog
                 iMax = dgvCallLog.SelectedRows.Count
             Case Else
                 ' An Undefined selection yields no rows, so the export only reports 100 and leaves
-                ' ExportResult unchanged.
+                ' ExportResult empty.
                 iMax = 0
         End Select
 
@@ -510,8 +515,13 @@ Public Class frmCallLog
     End Sub
 
     Private Sub bgwExport_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwExport.RunWorkerCompleted
+        _BackgroundWorkerInProgress = False
+        cbFilterIncomming.Enabled = True
+        cbFilterOutgoing.Enabled = True
         ' An empty result leaves the clipboard untouched.
-        If Not String.IsNullOrEmpty(ExportResult) Then
+        If e.Error IsNot Nothing Then
+            lblSelectedCall.Text = "Export failed: " & e.Error.Message
+        ElseIf Not String.IsNullOrEmpty(ExportResult) Then
             ' Runs on the UI thread, where clipboard access is allowed.
             Clipboard.Clear()
             ' Passing True keeps the text on the clipboard after the application exits.
