@@ -54,6 +54,7 @@ Public Class SettingsAccountWrapper
         If Not My.Settings.Accounts Is Nothing Then
             For Each entry As String In My.Settings.Accounts()
                 Dim account As SettingsAccount = SettingsAccount.DeSerializeString(entry)
+                If account Is Nothing Then Continue For
                 ' isNew is not stored, so it is reset here to mark accounts that already exist in
                 ' settings.
                 account.isNew = False
@@ -79,7 +80,7 @@ Public Class SettingsAccountWrapper
         End If
         If delete Then
             For i = 0 To My.Settings.Accounts.Count - 1
-                If SettingsAccount.DeSerializeString(My.Settings.Accounts.Item(i)).ID = account.ID Then
+                If SettingsAccount.DeSerializeString(My.Settings.Accounts.Item(i))?.ID = account.ID Then
                     My.Settings.Accounts.RemoveAt(i)
                     Exit For
                 End If
@@ -88,7 +89,7 @@ Public Class SettingsAccountWrapper
         Else
             Dim found As Boolean = False
             For i = 0 To My.Settings.Accounts.Count - 1
-                If SettingsAccount.DeSerializeString(My.Settings.Accounts.Item(i)).ID = account.ID Then
+                If SettingsAccount.DeSerializeString(My.Settings.Accounts.Item(i))?.ID = account.ID Then
                     My.Settings.Accounts.Item(i) = account.Serialize
                     found = True
                     Exit For
@@ -110,7 +111,7 @@ Public Class SettingsAccountWrapper
         Dim entries As New ArrayList
         For Each entry As SettingsAccount In getAccounts()
             ' Matches on port and a case-insensitive host. The first stored match is returned.
-            If (entry.Port = port) AndAlso (entry.Server.Equals(Hostname, StringComparison.OrdinalIgnoreCase)) Then
+            If (entry.Port = port) AndAlso (String.Equals(entry.Server, Hostname, StringComparison.OrdinalIgnoreCase)) Then
                 Return entry
             End If
         Next
