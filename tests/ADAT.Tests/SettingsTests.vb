@@ -142,6 +142,9 @@ Public Class SettingsTests
                      page.DataGridView2.Rows.Add("[0-9", "", True)
                      page.DataGridView2.Rows(7).Selected = True
                      page.btnClnNumSortBottom.PerformClick()
+                     ' Moved up and then to the top, the rule stays a regular expression.
+                     page.btnClnNumSortUp.PerformClick()
+                     page.btnClnNumSortTop.PerformClick()
                  End Sub)
             Click(frm.btnSaveClose)
             Assert.Equal("0612345678", OnUi(Function() Clean.Invoke(Manager, {"+31 (0)6-1234 5678"})))
@@ -314,6 +317,13 @@ Public Class SettingsTests
         Assert.Equal(a.Serialize(), b.Serialize())
         Assert.Equal({"2", "1"}, b.MonitoringExtensions.Select(Function(m) m.Extension))
         Assert.Null(SettingsAccount.DeSerializeString("<SettingsAccount"))
+        ' A stored string that does not read back is passed over; the other accounts still load and save.
+        SaveSettings(Sub() Settings.Accounts.Insert(0, "<SettingsAccount"))
+        Try
+            Assert.Equal(SettingsAccountWrapper.AppliedActionType.Changed, SettingsAccountWrapper.saveAccount(SettingsAccountWrapper.getAccountByID(1)))
+        Finally
+            SaveSettings(Sub() Settings.Accounts.RemoveAt(0))
+        End Try
     End Sub
 
     ''' <summary>Account 1's rules run in order on the number to dial; a rule with no pattern is skipped.</summary>
