@@ -140,7 +140,7 @@ Public Class ADATStateManager
     ''' </summary>
     Private Sub Monitoring_Originate(ByVal sender As Object, ByVal e As Asterisk.NET.Manager.Event.OriginateResponseEvent)
         ' this is not an inbound call (would be 'Dial'), so log it as outgoing
-        adatCallLogger.logCallRegistration(e, Enums.StateManager.CallDirection.callOut)
+        adatCallLogger?.logCallRegistration(e, Enums.StateManager.CallDirection.callOut)
 
         ' pass to any listeners
         RaiseEvent OriginateResponseReceived(Me, New Events.StateManager.OriginateResponseReceivedEventArgs(e))
@@ -200,7 +200,7 @@ Public Class ADATStateManager
             End If
 
             ' log the call
-            adatCallLogger.logCallRegistration(e, MyDirection)
+            adatCallLogger?.logCallRegistration(e, MyDirection)
 
             ' Asterisk versions >= 1.4 have multiple ways of reporting the channel
             TheOtherName = GenericFunctions.getValueFromMultiversionObject(e.CallerId, e.CallerIdNum, True)
@@ -250,14 +250,14 @@ Public Class ADATStateManager
                 MyDirection = Enums.StateManager.CallDirection.callIn
             ElseIf MyState = "Ring" Or e.ChannelState = "4" Then
                 MyDirection = Enums.StateManager.CallDirection.callOut
-            ElseIf MyState = "Up" Or e.ChannelState = "6" Then
+            ElseIf (MyState = "Up" Or e.ChannelState = "6") AndAlso adatCallLogger IsNot Nothing Then
                 ' An answered channel carries no direction itself, so it is looked up from
                 ' what the logger stored for this UniqueId.
                 MyDirection = CType(adatCallLogger.getCallDirection(e.UniqueId), Enums.StateManager.CallDirection)
             End If
 
             ' The direction is looked up before this state change is logged.
-            adatCallLogger.logStateChange(e)
+            adatCallLogger?.logStateChange(e)
 
             ' Report a state change
             RaiseEvent OwnExtensionStateChanged(Me, New Events.StateManager.OwnExtensionStateChangedEventArgs(TheOtherID, TheOtherName, e.CallerIdName, MyDirection, e, Enums.StateManager.StatusChangedType.byNewState))
@@ -288,7 +288,7 @@ Public Class ADATStateManager
             MyDirection = Enums.StateManager.CallDirection.undefined
 
             ' If no dial was logged for this UniqueId, the direction stays undefined.
-            Dim CallDirectionDataRow As System.Data.DataRow = adatCallLogger.findFirstDialByAsteriskID(e.UniqueId)
+            Dim CallDirectionDataRow As System.Data.DataRow = adatCallLogger?.findFirstDialByAsteriskID(e.UniqueId)
             ' to prevent garbage-in-errors
             If Not CallDirectionDataRow Is Nothing Then
                 Try
@@ -300,7 +300,7 @@ Public Class ADATStateManager
                 End Try
             End If
 
-            adatCallLogger.logStateChange(e)
+            adatCallLogger?.logStateChange(e)
 
             ' Asterisk versions >= 1.4 have multiple ways of reporting the channel
             TheOtherName = GenericFunctions.getValueFromMultiversionObject(e.CallerId, e.CallerIdNum, True)
