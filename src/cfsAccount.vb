@@ -850,18 +850,11 @@ Public Class cfsAccount
         (range = mode.up Or range = mode.top) And selrowindex > 0) Then
 
             'fill array with current row
-            Dim sTmp(4) As String
-            Dim oTmp(4) As Object
+            Dim sTmp(4) As Object
             ' The saved copy holds up to five columns; both grids have two or three. Cell values
-            ' are stored as their text, and empty cells as empty strings.
+            ' keep their type, so a regex flag stays a Boolean.
             For i = 0 To theDatagrid.Columns.Count - 1
-                Dim nothingValue As Object = theDatagrid.Rows(selrowindex).Cells(i).Value
-                oTmp(i) = nothingValue
-                If nothingValue IsNot Nothing Then
-                    sTmp(i) = nothingValue.ToString()
-                Else
-                    sTmp(i) = String.Empty
-                End If
+                sTmp(i) = theDatagrid.Rows(selrowindex).Cells(i).Value
             Next
 
             'check the direction of rowswiping
@@ -878,14 +871,11 @@ Public Class cfsAccount
                     ' Swaps values cell by cell while the row objects stay in place, then
                     ' selection follows the moved values.
                     theDatagrid.Rows(selrowindex).Cells(i).Value = theDatagrid.Rows(iOtherRow).Cells(i).Value
-                    theDatagrid.Rows(iOtherRow).Cells(i).Value = oTmp(i)
+                    theDatagrid.Rows(iOtherRow).Cells(i).Value = sTmp(i)
                 Next
                 toSelect(iOtherRow, theDatagrid)
             ElseIf range = mode.top Or range = mode.bottom Then
                 reshuffleRows(sTmp, selrowindex, range, theDatagrid)
-                For i = 0 To theDatagrid.Columns.Count - 1
-                    theDatagrid.Rows(If(range = mode.top, 0, theDatagrid.Rows.Count - 2)).Cells(i).Value = oTmp(i)
-                Next
             End If
         End If
     End Sub
@@ -895,7 +885,7 @@ Public Class cfsAccount
     ''' selected becomes C,A,B,D. For bottom, the rows after sel move up one and the saved row goes
     ''' to the last data row, so A,B,C,D plus the placeholder with B selected becomes A,C,D,B.
     ''' </summary>
-    Private Sub reshuffleRows(ByVal sTmp() As String, ByVal iSelectedRow As Integer, ByVal Range As mode, ByRef theDatagrid As DataGridView)
+    Private Sub reshuffleRows(ByVal sTmp() As Object, ByVal iSelectedRow As Integer, ByVal Range As mode, ByRef theDatagrid As DataGridView)
         Dim time As Integer 'top of list
         Dim maxrow As Integer
         Dim iRow As Integer
@@ -913,7 +903,7 @@ Public Class cfsAccount
                 Next
                 'overschrijf de first
                 For iColumn = 0 To theDatagrid.Columns.Count - 1
-                    theDatagrid.Rows(time).Cells(iColumn).Value = sTmp(iColumn).ToString
+                    theDatagrid.Rows(time).Cells(iColumn).Value = sTmp(iColumn)
                 Next
                 toSelect(time, theDatagrid)
             End If
@@ -929,7 +919,7 @@ Public Class cfsAccount
                 Next
                 'overschrijf de last
                 For iColumn = 0 To theDatagrid.Columns.Count - 1
-                    theDatagrid.Rows(maxrow).Cells(iColumn).Value = sTmp(iColumn).ToString
+                    theDatagrid.Rows(maxrow).Cells(iColumn).Value = sTmp(iColumn)
                 Next
                 toSelect(maxrow, theDatagrid)
             End If
