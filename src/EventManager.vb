@@ -69,10 +69,10 @@ Public Class EventManager
                 Case "ringing"
                     If SearchReusult.SourceID = e.UniqueId Then
                         ' the other party is being called by you.
-                        SearchReusult.CallStatus = Enums.ADATCallStatus.Ringing_Incomming
+                        SearchReusult.CallStatus = Enums.ADATCallStatus.Ringing_Callee
                     Else
                         'you are being called. So we expect that a dial element is already by.
-                        SearchReusult.CallStatus = Enums.ADATCallStatus.Ringing_Callee
+                        SearchReusult.CallStatus = Enums.ADATCallStatus.Ringing_Incomming
                     End If
                 Case "up"
                     ' so according to asterisk, this CallInformation is setup... the waiting is now over :)

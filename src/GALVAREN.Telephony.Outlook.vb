@@ -138,7 +138,8 @@ Public Class Contacts
     End Sub
 
     Public Function getContacts(Optional ByVal filter As String = "") As DataTable
-        ' Nothing is returned until a load succeeds. After LoadError the state stays Loading.
+        ' Nothing is returned until a load succeeds. After LoadError the earlier contacts are
+        ' returned again, if there are any.
         If Status = Enums.ContactDatastoreState.Loaded Then
             If IsNothing(m_contacts) Then
                 Return Nothing
@@ -172,6 +173,7 @@ Public Class Contacts
     Public Event LoadError(ByVal Message As String)
 
     Private Sub Loader_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles loader.RunWorkerCompleted
+        m_state = If(m_contacts Is Nothing, Enums.ContactDatastoreState.Empty, Enums.ContactDatastoreState.Loaded)
         If Not IsNothing(e.Error) Then
             RaiseEvent LoadError(e.Error.Message)
             Return

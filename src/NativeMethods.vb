@@ -55,7 +55,7 @@ Friend NotInheritable Class NativeMethods
 
     <DllImport("Kernel32.dll", EntryPoint:="GetPrivateProfileStringA", SetLastError:=True)> _
     Friend Shared Function GetPrivateProfileStringA(ByVal section As String, _
-     ByVal key As String, ByVal def As String, ByVal retVal As String, _
+     ByVal key As String, ByVal def As String, ByVal retVal As System.Text.StringBuilder, _
      ByVal size As Integer, ByVal fileName As String) As Integer
     End Function
 #End Region

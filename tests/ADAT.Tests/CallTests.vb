@@ -92,19 +92,23 @@ Public Class CallTests
 
     <Fact>
     Public Sub UserEventsRunWithTheirPlaceholdersFilled()
-        Dim file As String = Nothing, uri = Recorder(file), opened = XdgOpenRecorder()
+        Dim file As String = Nothing, uri = Recorder(file), opened = XdgOpenRecorder(), timeFile As String = Nothing, timeUri = Recorder(timeFile)
         UseAccount(Sub(a) a.EventCatchList.AddRange({
             New ADAT.UserAttachedEventDefinition(uri & " connected %%DA%%.", OnAccountConnected),
             New ADAT.UserAttachedEventDefinition(uri & " ring %%OA%% %%OANAME%% %%DA%%", OnRing),
             New ADAT.UserAttachedEventDefinition("http://127.0.0.1:8080/crm?caller=%%CALLERID%%", OnRing),
             New ADAT.UserAttachedEventDefinition(uri & " answer %%CALLERID%% %%OWNID%%", OnAnswered),
-            New ADAT.UserAttachedEventDefinition(uri & " hangup %%OA%% %%DA%%", OnHangup)}))
+            New ADAT.UserAttachedEventDefinition(uri & " hangup %%OA%% %%DA%%", OnHangup),
+            New ADAT.UserAttachedEventDefinition(timeUri & " %%d%% %%M%% %%m%% %%s%% %%dd%% %%MM%% %%mm%% %%ss%%", OnHangup)}))
         Disconnect()
         Connect()
         CallFrom300("201", "Carol")
-        WaitFor(Function() Lines(file).Length = 4 AndAlso Lines(opened).Length = 1)
+        WaitFor(Function() Lines(file).Length = 4 AndAlso Lines(opened).Length = 1 AndAlso Lines(timeFile).Length = 1)
         Assert.Equal({"connected .", "ring 300 Carol 201", "answer 300 201", "hangup 300 201"}, Lines(file))
         Assert.Equal({"http://127.0.0.1:8080/crm?caller=300"}, Lines(opened))
+        ' The one-letter day, month, minute and second are the numbers without a leading zero.
+        Dim time = Lines(timeFile)(0).Split(" "c)
+        Assert.Equal(time.Skip(4), time.Take(4).Select(Function(x) x.PadLeft(2, "0"c)))
     End Sub
 
     <Fact>

@@ -75,6 +75,14 @@ Public Class PhonebookTests
             press(Keys.Escape)
             ' The form goes back to the bar alone, the bar where it was.
             Assert.True(OnUi(Function() Not pb.Visible AndAlso form.Height < 60 AndAlso form.Bottom = bottom))
+            ' A reload that fails (the file is gone) leaves the contacts loaded before in use.
+            WithSources(Nothing, Xml, Sub()
+                                          IO.File.Delete(IO.Path.Combine(DataFolder, "contacts.xml"))
+                                          OnUi(Sub() manager.InitializeAfterConfig(True))
+                                          WaitFor(Function() Field(Of ADAT.Contacts)(manager, "_ManagerContacts").Status = ADAT.Enums.ContactDatastoreState.Loaded)
+                                      End Sub)
+            ' The settings reload gives the bar a new suggestion list.
+            pb = Field(Of ADAT.ucPhoneBook)(form, "m_PhoneBook")
             OnUi(Sub() tb.Text = "golf")
             OnUi(Sub() Field(Of ToolStripMenuItem)(form, "_ConnectToolStripMenuItem").PerformClick())
             WaitFor(Function() manager.isConnected())
